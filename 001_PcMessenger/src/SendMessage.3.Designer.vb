@@ -1,0 +1,4 @@
+Partial Class SendMessage
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,5 @@
+Partial Public Class frmPcMessenger
+    Inherits System.Windows.Forms.Form
+
+
+End Class
