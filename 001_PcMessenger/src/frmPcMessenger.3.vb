@@ -6,7 +6,7 @@ Imports Microsoft.Win32
 Imports System.Text.Encoding
 Imports System.IO
 Imports System.IO.Stream
-Imports Interop.eWebSDKLib
+Imports eWebSDKLib
 
 Partial Public Class frmPcMessenger
     Inherits System.Windows.Forms.Form
