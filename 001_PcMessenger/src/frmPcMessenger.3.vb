@@ -543,7 +543,7 @@ Partial Public Class frmPcMessenger
             ' line.
             rtfTxt.SelectAll()
             rtfTxt.SelectionColor = Color.Green
-            rtfTxt.SelectionFont = New Font(New FontFamily(sFontName), Convert.ToSingle(sFontSize), FontStyle.Regular)
+            rtfTxt.SelectionFont = New Font(New FontFamily(sFontName), System.Convert.ToSingle(sFontSize), FontStyle.Regular)
             rtfTxt.DeselectAll()
             rtfTxt.SelectionStart = rtfTxt.TextLength + 1
             rtfTxt.SelectedText = vbCrLf
