@@ -25,7 +25,7 @@ Public Class frmLicense
             ' Registry.GetValue returns the default "nonreg" when the key exists but value "1"
             ' does not. It returns Nothing when the key itself is missing, so the check below must
             ' cover both cases.
-            serialNumber = My.Computer.Registry.GetValue("hkey_local_machine\Software\TalleviaPcMessenger", "1", "nonreg")
+            serialNumber = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\TalleviaPcMessenger", "1", "nonreg")
 
             If serialNumber = "nonreg" Or serialNumber Is Nothing Then 'key is not yet created
                 lblSerial.Text = "This is a 30 - days trial version."
@@ -142,11 +142,11 @@ Public Class frmLicense
             ' it back on the next start. Writing HKLM can raise UnauthorizedAccessException
             ' without elevated rights, which the handler catches below.
             If sRes >= 0 Then
-                If My.Computer.Registry.GetValue("hkey_local_machine\Software\TalleviaPcMessenger", "1", Nothing) Is Nothing Then
+                If My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\TalleviaPcMessenger", "1", Nothing) Is Nothing Then
                     My.Computer.Registry.LocalMachine.CreateSubKey("software\TalleviaPcMessenger")
-                    My.Computer.Registry.SetValue("hkey_local_machine\software\TalleviaPcMessenger", "1", strSerial)
+                    My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\TalleviaPcMessenger", "1", strSerial)
                 Else
-                    My.Computer.Registry.SetValue("hkey_local_machine\software\TalleviaPcMessenger", "1", strSerial)
+                    My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\TalleviaPcMessenger", "1", strSerial)
                 End If
                 ' The flag is set in the same step as the registry write, so the running session
                 ' and the stored serial agree without a restart.
@@ -308,11 +308,11 @@ Public Class frmLicense
             End If
 
             If sRes >= 0 Then
-                If My.Computer.Registry.GetValue("hkey_local_machine\Software\TalleviaPcMessenger", "1", Nothing) Is Nothing Then
+                If My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\TalleviaPcMessenger", "1", Nothing) Is Nothing Then
                     My.Computer.Registry.LocalMachine.CreateSubKey("software\TalleviaPcMessenger")
-                    My.Computer.Registry.SetValue("hkey_local_machine\software\TalleviaPcMessenger", "1", strSerial)
+                    My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\TalleviaPcMessenger", "1", strSerial)
                 Else
-                    My.Computer.Registry.SetValue("hkey_local_machine\software\TalleviaPcMessenger", "1", strSerial)
+                    My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\TalleviaPcMessenger", "1", strSerial)
                 End If
                 Udp._bLicenseUser = True
                 lblSerial.Text = strSerial
@@ -458,11 +458,11 @@ Public Class frmLicense
             End If
 
             If sRes >= 0 Then
-                If My.Computer.Registry.GetValue("hkey_local_machine\Software\TalleviaPcMessenger", "1", Nothing) Is Nothing Then
+                If My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\TalleviaPcMessenger", "1", Nothing) Is Nothing Then
                     My.Computer.Registry.LocalMachine.CreateSubKey("software\TalleviaPcMessenger")
-                    My.Computer.Registry.SetValue("hkey_local_machine\software\TalleviaPcMessenger", "1", strSerial)
+                    My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\TalleviaPcMessenger", "1", strSerial)
                 Else
-                    My.Computer.Registry.SetValue("hkey_local_machine\software\TalleviaPcMessenger", "1", strSerial)
+                    My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\TalleviaPcMessenger", "1", strSerial)
                 End If
                 ' Activate keeps the dialog open and swaps the buttons, so the same dialog now
                 ' offers Upgrade. Purchase and Upgrade close the dialog instead.

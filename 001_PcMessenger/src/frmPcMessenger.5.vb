@@ -50,7 +50,7 @@ Private Sub rtfGrdMsg_KeyPress(ByVal sender As Object, ByVal e As System.Windows
             strDecryptKey = ""
             objSDKLicense = New eWebSDKLib.eWebSDKClass
             objSDKLicense = CreateObject("eWebSDK")
-            sRegNumber = My.Computer.Registry.GetValue("hkey_local_machine\Software\TalleviaPcMessenger", "1", "nonreg")
+            sRegNumber = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\TalleviaPcMessenger", "1", "nonreg")
 
             ' Determine the registration due to product. The last digits determine the product.
             If sRegNumber = "nonreg" Or sRegNumber Is Nothing Then
@@ -350,13 +350,13 @@ Private Sub rtfGrdMsg_KeyPress(ByVal sender As Object, ByVal e As System.Windows
         End Try
     End Sub
 
-    Private Sub ShowUnReadMessage(ByVal intCurRow As Integer)
+    Private Sub ShowUnReadMessage(ByVal intCurRow As Integer, Optional ByVal bMarkRead As Boolean = True)
         Dim iTot As Integer
         Dim drMessage() As DataRow
         iTot = dgMessages.Rows.Count
 
         If iTot > 0 Then
-            If dgMessages.Item("RMark", intCurRow).Value = "0" Then 'Sometimes due to unwanted reason Mark read mesg as unread ,So mark it read
+            If bMarkRead AndAlso dgMessages.Item("RMark", intCurRow).Value = "0" Then 'Sometimes due to unwanted reason Mark read mesg as unread ,So mark it read
                 dgMessages.Item("RMark", intCurRow).Value = "1"
                 Udp.dsMessage.WriteXml(XMLWriter.MMESSAGE)
                 Udp.dsMessage.AcceptChanges()

@@ -71,11 +71,11 @@ Public Class frmRegistration
                     End If
                 End If
                 If eWebResult >= 0 Then
-                    If My.Computer.Registry.GetValue("hkey_local_machine\Software\TalleviaPcMessenger", "1", Nothing) Is Nothing Then
+                    If My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\TalleviaPcMessenger", "1", Nothing) Is Nothing Then
                         My.Computer.Registry.LocalMachine.CreateSubKey("software\TalleviaPcMessenger")
-                        My.Computer.Registry.SetValue("hkey_local_machine\software\TalleviaPcMessenger", "1", csSerial)
+                        My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\TalleviaPcMessenger", "1", csSerial)
                     Else
-                        My.Computer.Registry.SetValue("hkey_local_machine\software\TalleviaPcMessenger", "1", csSerial)
+                        My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\TalleviaPcMessenger", "1", csSerial)
                     End If
                     Udp._bLicenseUser = True
 
@@ -125,7 +125,7 @@ Public Class frmRegistration
             Dim _sSerialNo As String = ""
             Dim Result As eWebSDKLib.eWeb_ReturnValues
 
-            _sSerialNo = CStr(My.Computer.Registry.GetValue("hkey_local_machine\Software\TalleviaPcMessenger", "1", "nonreg"))
+            _sSerialNo = CStr(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\TalleviaPcMessenger", "1", "nonreg"))
 
             Me.TopMost = False
             If _sSerialNo = "nonreg" Or _sSerialNo Is Nothing Then
@@ -161,11 +161,11 @@ Public Class frmRegistration
                 End If
             End If
             If eWebResult >= 0 Then
-                If My.Computer.Registry.GetValue("hkey_local_machine\Software\TalleviaPcMessenger", "1", Nothing) Is Nothing Then
+                If My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\TalleviaPcMessenger", "1", Nothing) Is Nothing Then
                     My.Computer.Registry.LocalMachine.CreateSubKey("software\TalleviaPcMessenger")
-                    My.Computer.Registry.SetValue("hkey_local_machine\software\TalleviaPcMessenger", "1", _sSerialNo)
+                    My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\TalleviaPcMessenger", "1", _sSerialNo)
                 Else
-                    My.Computer.Registry.SetValue("hkey_local_machine\software\TalleviaPcMessenger", "1", _sSerialNo)
+                    My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\software\TalleviaPcMessenger", "1", _sSerialNo)
                 End If
                 Udp._bLicenseUser = True
 
