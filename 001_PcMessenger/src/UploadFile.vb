@@ -108,6 +108,119 @@ Module UploadFile
         End Try
     End Sub
 
+    Public Sub ReceiveTCPMessage()
+        Dim listener As Socket
+        Try
+            listener = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+            socRec = listener
+            listener.Bind(New IPEndPoint(IPAddress.Any, 19001))
+            listener.Listen(10)
+        Catch ex As Exception
+            ShowError(ex.Message, MsgBoxStyle.Critical)
+            Exit Sub
+        End Try
+        Do
+            Dim handler As Socket
+            Try
+                handler = listener.Accept()
+            Catch ex As Exception
+                ' socRec was closed by the close path.
+                Exit Do
+            End Try
+            Dim msgReceived As New System.IO.MemoryStream
+            Try
+                Dim Message() As Byte = New Byte(131072) {}
+                Dim iRead As Integer
+                ' The sender closes after the message, so everything up to the close is one message.
+                iRead = handler.Receive(Message)
+                While iRead > 0
+                    msgReceived.Write(Message, 0, iRead)
+                    iRead = handler.Receive(Message)
+                End While
+                ' Udp.IsUserConnect connects and closes without sending anything.
+                If msgReceived.Length > 0 Then
+                    ' Fields: machine, user, time, attachments, type, plain text, RTF.
+                    Dim datarray As String() = Split(Encoding.ASCII.GetString(msgReceived.ToArray()), Udp.SPL, 7)
+                    If datarray.Length = 7 Then
+                        Dim xDoc As String
+                        xDoc = XMLWriter.SaveMessageRTF(datarray(6), True)
+                        RaiseEvent ReplyMessageReceivedTCP(UCase(datarray(0)), datarray(1), datarray(2), datarray(3), datarray(4), xDoc, datarray(5))
+                    End If
+                End If
+            Catch ex As ThreadAbortException
+            Catch ex As SocketException
+                If msgReceived.Length > 0 Then ShowError("Remote connection has closed.", MsgBoxStyle.Critical)
+            Catch ex As Exception
+                ShowError(ex.Message, MsgBoxStyle.Critical)
+            Finally
+                msgReceived.Close()
+                handler.Close()
+            End Try
+        Loop
+    End Sub
+
+    Public Sub ReceiveMesFile()
+        Dim listener As Socket
+        Try
+            listener = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+            socFileRec = listener
+            listener.Bind(New IPEndPoint(IPAddress.Any, 19064))
+            listener.Listen(10)
+        Catch ex As Exception
+            ShowError(ex.Message, MsgBoxStyle.Critical)
+            Exit Sub
+        End Try
+        Do
+            Dim handler As Socket
+            Try
+                handler = listener.Accept()
+            Catch ex As Exception
+                ' socFileRec was closed by the close path.
+                Exit Do
+            End Try
+            Dim destStream As FileStream = Nothing
+            Try
+                Dim fileBuffer As Byte() = New Byte(131072) {}
+                Dim headerStream As New System.IO.MemoryStream
+                Dim sHeader As String = ""
+                Dim iSpl As Integer = -1
+                Dim iRead As Integer
+                ' The header is the file name and Udp.SPL in ASCII; it may come in several reads.
+                Do
+                    iRead = handler.Receive(fileBuffer)
+                    If iRead = 0 Then Exit Do
+                    headerStream.Write(fileBuffer, 0, iRead)
+                    sHeader = Encoding.ASCII.GetString(headerStream.ToArray())
+                    iSpl = sHeader.IndexOf(Udp.SPL)
+                Loop While iSpl < 0
+                If iSpl > 0 Then
+                    Dim sFolder As String = XMLWriter._StartupPath & "\Receive"
+                    If Not System.IO.Directory.Exists(sFolder) Then
+                        System.IO.Directory.CreateDirectory(sFolder)
+                    End If
+                    destStream = New FileStream(sFolder & "\" & sHeader.Substring(0, iSpl), FileMode.Create, FileAccess.Write)
+                    ' ASCII has one byte per character, so the file's first bytes start right after the separator.
+                    Dim iStart As Integer = iSpl + Udp.SPL.Length
+                    destStream.Write(headerStream.ToArray(), iStart, CInt(headerStream.Length) - iStart)
+                    headerStream.Close()
+                    iRead = handler.Receive(fileBuffer)
+                    Do While iRead > 0
+                        destStream.Write(fileBuffer, 0, iRead)
+                        iRead = handler.Receive(fileBuffer)
+                    Loop
+                End If
+            Catch ex As ThreadAbortException
+            Catch ex As SocketException
+                ShowError("Remote connection has closed.", MsgBoxStyle.Critical)
+            Catch ex As Exception
+                ShowError(ex.Message, MsgBoxStyle.Critical)
+            Finally
+                If IsNothing(destStream) = False Then destStream.Close()
+                handler.Close()
+            End Try
+        Loop
+    End Sub
+
     Private Sub ShowError(ByVal sError As String, ByVal Msgstyle As MsgBoxStyle)
         MsgBox(sError, Msgstyle)
         XMLWriter.WriteToLogFile(_LocalUser, "", FormatDateTime(Now, DateFormat.GeneralDate), sError, "UPLOAD")
