@@ -88,8 +88,6 @@ Namespace PolarSpellChecker
 
         Private WithEvents linked As SpellCheckRichText
         Private busy As Boolean
-        Private savedMenu As ContextMenuStrip
-        Private menuSwapped As Boolean
 
         Private bAsYouType As Boolean
         Private bCaseSensitive As Boolean
@@ -282,6 +280,22 @@ Namespace PolarSpellChecker
             Dim lc As String = chunk.ToLower
             Return lc.Contains("://") OrElse lc.Contains("www.") OrElse lc.Contains("\") OrElse _
                 lc.StartsWith("/") OrElse (lc.Contains("@") AndAlso lc.Contains("."))
+        End Function
+
+        ''' <summary>
+        ''' Whether the word of the linked control at character index pos is misspelled; if so,
+        ''' start and word give it.
+        ''' </summary>
+        Public Function IsMisspelledAt(ByVal pos As Integer, ByRef start As Integer, ByRef word As String) As Boolean
+            If linked Is Nothing Then Return False
+            For Each p As Point In MisspelledWords(linked.Text)
+                If pos >= p.X AndAlso pos < p.X + p.Y Then
+                    start = p.X
+                    word = linked.Text.Substring(p.X, p.Y)
+                    Return True
+                End If
+            Next
+            Return False
         End Function
 
         Private Function MisspelledWords(ByVal s As String) As List(Of Point)
@@ -516,45 +530,6 @@ Namespace PolarSpellChecker
             ReplaceAt(start, word.Length, autoCorrect(word))
             linked.Select(caret + autoCorrect(word).Length - word.Length, 0)
             busy = False
-        End Sub
-
-        ''' <summary>
-        ''' A right click on a marked word shows its suggestions instead of the control's own
-        ''' menu; choosing one replaces the word.
-        ''' </summary>
-        Private Sub linked_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles linked.MouseDown
-            If menuSwapped Then
-                linked.ContextMenuStrip = savedMenu
-                menuSwapped = False
-            End If
-            If e.Button <> MouseButtons.Right OrElse Not bAsYouType Then Return
-            Dim idx As Integer = linked.GetCharIndexFromPosition(e.Location)
-            For Each p As Point In linked.Marks
-                If idx >= p.X AndAlso idx < p.X + p.Y Then
-                    Dim word As String = linked.Text.Substring(p.X, p.Y)
-                    Dim menu As New ContextMenuStrip
-                    If GetSuggestionCount(word) = 0 Then
-                        menu.Items.Add("( No suggestions )").Enabled = False
-                    End If
-                    For n As Integer = 1 To GetSuggestionCount(word)
-                        Dim item As ToolStripItem = menu.Items.Add(GetSuggestion(word, n))
-                        Dim mark As Point = p
-                        AddHandler item.Click, Sub(s As Object, ea As EventArgs)
-                                                   If linked.Text.Substring(mark.X, mark.Y) = word Then ReplaceAt(mark.X, mark.Y, CType(s, ToolStripItem).Text)
-                                               End Sub
-                    Next
-                    savedMenu = linked.ContextMenuStrip
-                    menuSwapped = True
-                    linked.ContextMenuStrip = menu
-                    AddHandler menu.Closed, Sub()
-                                                If menuSwapped Then
-                                                    linked.ContextMenuStrip = savedMenu
-                                                    menuSwapped = False
-                                                End If
-                                            End Sub
-                    Exit For
-                End If
-            Next
         End Sub
 #End Region
 

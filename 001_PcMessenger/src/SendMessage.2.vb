@@ -187,6 +187,110 @@ Partial Public Class SendMessage
 
     End Sub
 
+    Private Sub tsmNewMsg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmNewMsg.Click
+        tsbtnSend_Buttonclick(sender, e)
+    End Sub
+
+#Region " Draft "
+    ''' <summary>
+    ''' Saves the RTF in the draft folder and a "D" row with the chosen recipient, the text and the
+    ''' attachment paths (_DAtteched). The window stays open.
+    ''' </summary>
+    Private Sub tsbtnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnSave.Click
+        Try
+            Call XMLWriter.WriteMessage(tscboUsers.ComboBox.Text, tscboUsers.ComboBox.SelectedValue, "", txtMessages.Text, XMLWriter.SaveDraft(txtMessages.Rtf), _DAtteched, False, "D")
+            sslblsndMsg.Text = "  Message saved to the Draft Folder"
+        Catch ex As Exception
+            ShowError(ex.Message, MsgBoxStyle.Critical)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Lists the "D" rows of the message table in dgDraft, in table order, as frmPcMessenger does.
+    ''' </summary>
+    Private Sub tsmDraft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmDraft.Click
+        dgDraft.Rows.Clear()
+        If Udp.dsMessage.Tables.Count > 0 Then
+            For Each oRow As DataRow In Udp.dsMessage.Tables(0).Rows
+                If oRow("MType").ToString = "D" Then
+                    dgDraft.Rows.Add(oRow("Message").ToString, oRow("User").ToString, oRow("RMSG").ToString, oRow("Attach").ToString, oRow("RHost").ToString, oRow("RMark").ToString)
+                End If
+            Next
+        End If
+        If dgDraft.Rows.Count = 0 Then
+            MsgBox("There is no Saved draft....", MsgBoxStyle.Information)
+            Exit Sub
+        End If
+        TsMessage.Enabled = False
+        txtMessages.Enabled = False
+        gbDraft.Visible = True
+        dgDraft.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Puts the selected draft into the message: its RTF file, its recipient and its attachments.
+    ''' _DraftmsgID becomes the draft's row in the message table, so that sending deletes it.
+    ''' </summary>
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        Try
+            If IsNothing(dgDraft.CurrentRow) Then Exit Sub
+            ' The same count as frmPcMessenger.btnOK_Click: the n-th "D" row of the table.
+            Udp._DraftmsgID = -1
+            For iRowCount As Integer = 0 To Udp.dsMessage.Tables(0).Rows.Count - 1
+                If Udp.dsMessage.Tables(0).Rows(iRowCount)("MType").ToString = "D" Then
+                    Udp._DraftmsgID = Udp._DraftmsgID + 1
+                    If Udp._DraftmsgID = dgDraft.CurrentRow.Index Then
+                        Udp._DraftmsgID = iRowCount
+                        Exit For
+                    End If
+                End If
+            Next
+            Dim sFile As String = XMLWriter._StartupPath & dgDraft.CurrentRow.Cells("RMSG").Value
+            If System.IO.File.Exists(sFile) Then
+                txtMessages.LoadFile(sFile)
+            Else
+                txtMessages.Text = dgDraft.CurrentRow.Cells("Message").Value
+            End If
+            ' The recipient's host is preselected when the user list is refilled.
+            _sNewSelected = dgDraft.CurrentRow.Cells("RHost").Value
+            lblUser_Click(Nothing, Nothing)
+            For Each sPath As String In dgDraft.CurrentRow.Cells("Attach").Value.ToString.Split(New Char() {"|"c}, StringSplitOptions.RemoveEmptyEntries)
+                If ShowAttachment(sPath) Then
+                    _DAtteched = _DAtteched & "|" & sPath
+                    _bAttachment = True
+                End If
+            Next
+            btnClose_Click(Nothing, Nothing)
+        Catch ex As Exception
+            ShowError(ex.Message, MsgBoxStyle.Critical)
+        End Try
+    End Sub
+
+    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
+        gbDraft.Visible = False
+        TsMessage.Enabled = True
+        txtMessages.Enabled = True
+        txtMessages.Focus()
+    End Sub
+
+    Private Sub dgDraft_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgDraft.DoubleClick
+        btnOK_Click(sender, e)
+    End Sub
+
+    Private Sub dgDraft_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgDraft.KeyDown
+        'Escape --> close the draft
+        If e.KeyCode = System.Windows.Forms.Keys.Escape Then
+            btnClose_Click(Nothing, Nothing)
+        End If
+    End Sub
+
+    Private Sub dgDraft_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles dgDraft.KeyPress
+        If e.KeyChar = Chr(13) Then
+            btnOK_Click(Nothing, Nothing)
+        End If
+    End Sub
+#End Region
+
     Private Sub tsbtnSendFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnSendFile.Click
         Dim ofd As New OpenFileDialog
         Try

@@ -166,6 +166,22 @@ Partial Public Class SendMessage
     Private Sub tsbtnSpellCheck_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbtnSpellCheck.Click
         oSpell.CheckTextControl(PolarSpellChecker.scrCheckingRange.scrAllText)
     End Sub
+
+    ''' <summary>
+    ''' Raised by oSpell for each misspelled word: the dialog's answer and, for the change buttons,
+    ''' the new word in Replacement go back to the checker.
+    ''' </summary>
+    Private Sub SC_OnCustomDialog(ByVal BadWord As String, ByVal Replacement As System.Text.StringBuilder, ByVal CanUndo As Boolean, ByRef Response As PolarSpellChecker.sdaSpellDialogAction)
+        Dim f As New frmSpellChecker
+        f.oSpell = oSpell
+        f.BadWord = BadWord
+        f.Replacement = Replacement
+        f.CanUndo = CanUndo
+        f.oResponse = Response
+        f.ShowDialog(Me)
+        Response = f.oResponse
+        f.Dispose()
+    End Sub
 #End Region
 
 #Region " Cancel Button "
@@ -391,6 +407,43 @@ Partial Public Class SendMessage
                 Me.txtMessages.SelectAll()
                 Return
         End Select
+    End Sub
+#End Region
+
+#Region " Spelling "
+    ''' <summary>
+    ''' A right click on a misspelled word puts its suggestions in ChkSpellMenu and shows that menu
+    ''' instead of the text menu; any other click gives the text menu back.
+    ''' </summary>
+    Private Sub txtMessages_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles txtMessages.MouseDown
+        blnBadWrd = e.Button = Windows.Forms.MouseButtons.Right AndAlso oSpell.IsMisspelledAt(txtMessages.GetCharIndexFromPosition(e.Location), iWPos, strWord)
+        If blnBadWrd Then
+            ChkSpellMenu.Items.Clear()
+            For n As Integer = 1 To oSpell.GetSuggestionCount(strWord)
+                ChkSpellMenu.Items.Add(oSpell.GetSuggestion(strWord, n))
+            Next
+            If ChkSpellMenu.Items.Count = 0 Then ChkSpellMenu.Items.Add("( No suggestions )").Enabled = False
+            txtMessages.ContextMenuStrip = ChkSpellMenu
+        Else
+            txtMessages.ContextMenuStrip = FormatContextMenu
+        End If
+    End Sub
+
+    Private Sub ChkSpellMenu_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ChkSpellMenu.ItemClicked
+        If blnBadWrd Then
+            txtMessages.Select(iWPos, strWord.Length)
+            txtMessages.SelectedText = e.ClickedItem.Text
+            blnBadWrd = False
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The word is kept when the menu closes for a click, since the click may come after the
+    ''' closing.
+    ''' </summary>
+    Private Sub ChkSpellMenu_Closing(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosingEventArgs) Handles ChkSpellMenu.Closing
+        txtMessages.ContextMenuStrip = FormatContextMenu
+        If e.CloseReason <> ToolStripDropDownCloseReason.ItemClicked Then blnBadWrd = False
     End Sub
 #End Region
 #End Region

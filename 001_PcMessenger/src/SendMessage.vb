@@ -302,6 +302,8 @@ SpellEnd:
                 oSpell = Nothing
             End If
 
+            ' Closing drops the reopened draft, so that a later send deletes no row by a stale index.
+            Udp._DraftmsgID = -1
             ' The shared send buffer is cleared on every close.
             UploadFile.sTcpRTFSnd = ""
             UploadFile.sTcpRTFSnd = Nothing
