@@ -83,6 +83,7 @@ Partial Public Class frmPcMessenger
             AddHandler Udp.UserLogOut, AddressOf UserLogOut
             AddHandler Udp.UserReceived, AddressOf UserReceived
             AddHandler Udp.ReplyMessageReceived, AddressOf ReplyMessageReceived
+            AddHandler Udp.JoinConference, AddressOf JoinConference
             AddHandler UploadFile.ReplyMessageReceivedTCP, AddressOf ReplyMessageReceivedTCP
 
 
