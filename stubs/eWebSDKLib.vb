@@ -81,16 +81,3 @@ Namespace eWebSDKLib
     End Class
 
 End Namespace
-
-' The main window's file "frmPcMessenger.3.vb" has "Imports Interop.eWebSDKLib" and uses nothing
-' from it. Without a public namespace of that name the Imports binds to a private class named
-' Interop in the System reference assembly and fails (BC30389), so the namespace is given here,
-' holding only this empty class.
-Namespace Interop.eWebSDKLib
-
-    Public NotInheritable Class Placeholder
-        Private Sub New()
-        End Sub
-    End Class
-
-End Namespace
