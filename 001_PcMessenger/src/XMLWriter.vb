@@ -646,7 +646,7 @@ Module XMLWriter
         For Each Filename As String In Directory.GetFiles(_StartupPath & "\smiley")
             Dim oInfo As New FileInfo(Filename)
             If ".GIF|.JPG|.BMP|.ICO|.PNG|.TIF|.JPEG".IndexOf(oInfo.Extension.ToUpper) <> -1 AndAlso oInfo.Length <= 5000 Then
-                imageList.Images.Add(New Bitmap(Filename, True))
+                imageList.Images.Add(New Bitmap(IO.Path.GetFullPath(Filename), True))
             End If
             ' count includes every file in the folder, skipped ones too, so it can exceed
             ' imageList.Images.Count.
