@@ -1,0 +1,80 @@
+' Starts PcMessenger's main window once for the tests, as the program starts it: behind the
+' trial registration dialog (Continue Trial Period) and the first-run display-name dialog, on a
+' thread of its own with its own message loop. Run the tests inside a host of the LAN stand-in.
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports System.Text
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Class Messenger
+    Public Shared ReadOnly UserName As String = "tester"
+    Public Main As frmPcMessenger
+
+    Public Sub New()
+        If File.Exists(XMLWriter._CUserPath & "\XML\Settings\Profile.xml") Then File.Delete(XMLWriter._CUserPath & "\XML\Settings\Profile.xml")
+        Dim ready As New ManualResetEvent(False)
+        Dim ui As New Thread(Sub()
+                                 Dim answer As New Windows.Forms.Timer With {.Interval = 300}
+                                 AddHandler answer.Tick, Sub()
+                                                             Dim reg As Form = Application.OpenForms("frmRegistration")
+                                                             If reg IsNot Nothing Then Click(reg, "btnTrial")
+                                                             Dim usr As Form = Application.OpenForms("frmUser")
+                                                             If usr IsNot Nothing Then
+                                                                 Control(usr, "txtDisplayName").Text = UserName
+                                                                 Click(usr, "btnOK")
+                                                             End If
+                                                         End Sub
+                                 answer.Start()
+                                 Main = New frmPcMessenger
+                                 AddHandler Main.Shown, Sub() ready.Set()
+                                 Application.Run(Main)
+                             End Sub)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.IsBackground = True
+        ui.Start()
+        Assert.True(ready.WaitOne(60000), "the main window did not open")
+    End Sub
+
+    ''' <summary>Runs f on the main window's thread.</summary>
+    Public Function OnUI(Of T)(ByVal f As Func(Of T)) As T
+        Return CType(Main.Invoke(f), T)
+    End Function
+
+    ''' <summary>Waits up to 15 s for a condition read on the main window's thread.</summary>
+    Public Function WaitFor(ByVal f As Func(Of Boolean)) As Boolean
+        For i As Integer = 1 To 75
+            If OnUI(f) Then Return True
+            Thread.Sleep(200)
+        Next
+        Return False
+    End Function
+
+    ''' <summary>Sends a datagram in the program's own format to its UDP port, as another host does.</summary>
+    Public Shared Sub SendUdp(ByVal ParamArray fields() As String)
+        Dim data As Byte() = Encoding.Unicode.GetBytes(String.Join(Udp.SPL, fields))
+        Using c As New UdpClient()
+            c.Send(data, data.Length, New IPEndPoint(IPAddress.Parse(Udp._sLocalHost), Udp._iPort))
+        End Using
+    End Sub
+
+    Public Shared Function Control(ByVal f As Form, ByVal name As String) As Control
+        Return f.Controls.Find(name, True)(0)
+    End Function
+
+    Public Shared Sub Click(ByVal f As Form, ByVal name As String)
+        CType(Control(f, name), Button).PerformClick()
+    End Sub
+
+    ''' <summary>Calls a private member of the form, as its own handlers do.</summary>
+    Public Shared Function CallPrivate(ByVal o As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Return o.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(o, args)
+    End Function
+End Class
+
+<CollectionDefinition("Messenger")>
+Public Class MessengerCollection
+    Implements ICollectionFixture(Of Messenger)
+End Class
