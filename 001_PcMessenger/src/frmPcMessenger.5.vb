@@ -9,6 +9,19 @@ Partial Public Class frmPcMessenger
 Private Sub rtfGrdMsg_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles rtfGrdMsg.KeyPress
         e.Handled = True
     End Sub
+    Private Sub rtfGrdMsg_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles rtfGrdMsg.KeyDown
+        ' KeyPress keeps the box read-only; copying and selecting still work from the keyboard.
+        If e.Control Then
+            Select Case e.KeyCode
+                Case Keys.C
+                    If rtfGrdMsg.SelectedText.Length > 0 Then rtfGrdMsg.Copy()
+                    e.Handled = True
+                Case Keys.A
+                    rtfGrdMsg.SelectAll()
+                    e.Handled = True
+            End Select
+        End If
+    End Sub
     Private Sub rtfGrdMsg_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles rtfGrdMsg.LinkClicked
         Process.Start(e.LinkText)
     End Sub
@@ -228,6 +241,80 @@ Private Sub rtfGrdMsg_KeyPress(ByVal sender As Object, ByVal e As System.Windows
 
         End Select
 
+    End Sub
+
+    Private Sub FormatContextMenu_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles FormatContextMenu.ItemClicked
+        Dim sSelectedMnuItem As String
+        sSelectedMnuItem = UCase(e.ClickedItem.Text)
+
+        Select Case sSelectedMnuItem
+
+            Case "COPY"
+                FormatContextMenu.Hide()
+                If rtfGrdMsg.SelectedText.Length > 0 Then rtfGrdMsg.Copy()
+            Case "SELECT ALL"
+                FormatContextMenu.Hide()
+                rtfGrdMsg.SelectAll()
+            Case "SAVE AS..."
+                FormatContextMenu.Hide()
+                Dim vDlg As SaveFileDialog = New SaveFileDialog
+                vDlg.Title = "Save As"
+                vDlg.OverwritePrompt = True
+                vDlg.Filter = "Rich Text Format (*.rtf)|*.rtf"
+                If vDlg.ShowDialog = DialogResult.OK Then
+                    rtfGrdMsg.SaveFile(vDlg.FileName, RichTextBoxStreamType.RichText)
+                End If
+                vDlg.Dispose()
+            Case "PRINT..."
+                FormatContextMenu.Hide()
+                ' The print button's handler acts when the button becomes checked.
+                tsBtnPrint.Checked = True
+
+        End Select
+
+    End Sub
+
+    Private Sub NotIconMessenger_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotIconMessenger.MouseClick
+        If e.Button = Windows.Forms.MouseButtons.Left Then
+            RestoreFromTray()
+        End If
+    End Sub
+
+    Private Sub NotIconMessenger_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotIconMessenger.MouseMove
+        ' The same unread count as the title.
+        NotIconMessenger.Text = "PcMessenger [" & _iTotUnread & " unread]"
+    End Sub
+
+    Private Sub NotFyContextMenu_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles NotFyContextMenu.ItemClicked
+        Dim sSelectedMnuItem As String
+        sSelectedMnuItem = UCase(e.ClickedItem.Text)
+        NotFyContextMenu.Hide()
+
+        Select Case sSelectedMnuItem
+
+            Case "RESTORE"
+                RestoreFromTray()
+            Case "SEND MESSAGE"
+                tsbtnSend_ButtonClick(Nothing, Nothing)
+            Case "LICENSE..."
+                frmLicense.ShowDialog(Me)
+            Case "ABOUT..."
+                About.ShowDialog(Me)
+            Case "SETTINGS..."
+                tsBtnOptions.Checked = True
+            Case "EXIT"
+                ' Exit from the tray skips the Close-button setting.
+                _bTaskClose = True
+                Me.Close()
+
+        End Select
+
+    End Sub
+
+    Private Sub RestoreFromTray()
+        Me.Show()
+        If Me.WindowState = FormWindowState.Minimized Then Me.WindowState = m_windowState
+        Me.Activate()
     End Sub
 
     Private Sub SaveAllAttachment()

@@ -79,12 +79,13 @@ Partial Public Class frmPcMessenger
 
             ' The handlers are attached before the listener threads start, so early arrivals are
             ' not lost.
-            AddHandler Udp.UserLogIn, AddressOf UserLogIn
-            AddHandler Udp.UserLogOut, AddressOf UserLogOut
-            AddHandler Udp.UserReceived, AddressOf UserReceived
-            AddHandler Udp.ReplyMessageReceived, AddressOf ReplyMessageReceived
-            AddHandler Udp.JoinConference, AddressOf JoinConference
-            AddHandler UploadFile.ReplyMessageReceivedTCP, AddressOf ReplyMessageReceivedTCP
+            ' The listener threads raise them; each handler runs on this form's thread.
+            AddHandler Udp.UserLogIn, Sub(h, u, d) Invoke(New MethodInvoker(Sub() UserLogIn(h, u, d)))
+            AddHandler Udp.UserLogOut, Sub(h, u) Invoke(New MethodInvoker(Sub() UserLogOut(h, u)))
+            AddHandler Udp.UserReceived, Sub(h, u, m, id, f) Invoke(New MethodInvoker(Sub() UserReceived(h, u, m, id, f)))
+            AddHandler Udp.ReplyMessageReceived, Sub(h, u, d, r, t, f, m) Invoke(New MethodInvoker(Sub() ReplyMessageReceived(h, u, d, r, t, f, m)))
+            AddHandler Udp.JoinConference, Sub(h, u, m, id) Invoke(New MethodInvoker(Sub() JoinConference(h, u, m, id)))
+            AddHandler UploadFile.ReplyMessageReceivedTCP, Sub(h, u, t, f, m, r, x) Invoke(New MethodInvoker(Sub() ReplyMessageReceivedTCP(h, u, t, f, m, r, x)))
 
 
             ' This runs before the socket is opened, which binds to Udp._iPort.
