@@ -387,6 +387,7 @@ Partial Public Class frmPcMessenger
             If dgMessages.DataSource IsNot Nothing Then
                 If dgMessages.Rows.Count > 0 Then
                     If dgMessages.SelectedRows.Count > 0 Then
+                        If MsgBox("Are you sure you want to Delete the current Message?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
                         ' Clone copies only the schema. On first use the holding set starts empty
                         ' and then collects each deleted row so it can be restored later.
                         If dsDelMessage.Tables.Count = 0 Then dsDelMessage = dsMessage.Clone

@@ -317,7 +317,7 @@ Partial Public Class frmPcMessenger
                 'Check for doubleclick here and also set the CurrentCell here to row 0
                 If dgMessages.Columns("User").HeaderText = "Sent To" And _bRestore = False Then
                     ViewMessage(True)
-                ElseIf dgMessages.Columns("User").HeaderText = "Drafts" Then
+                ElseIf dgMessages.Columns("User").HeaderText = "Draft(s)" Then
                     ViewMessage(True)
                 Else
                     If dgMessages.Rows.Count <> 0 Then dgMessages.CurrentCell = dgMessages(0, 0)
