@@ -246,7 +246,7 @@ Partial Public Class frmPcMessenger
 
     End Sub
 
-    Private Sub frmPcMessenger_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub frmPcMessenger_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.FormClosing
 
         Try
 
