@@ -4,7 +4,8 @@
 #   lan.sh add NAME [IP]   a host named NAME. Without IP it has loopback only, multicast kept on
 #                          it; with IP (e.g. 10.77.0.1) it joins the other hosts on a bridge in
 #                          the namespace "pclan", and every host's hosts file names them all.
-#   lan.sh run NAME CMD..  runs CMD on host NAME, whose host name is NAME.
+#   lan.sh run NAME CMD..  runs CMD on host NAME, whose host name is NAME and whose temporary
+#                          folder (TMPDIR) is its own, as on a machine of its own.
 #   lan.sh del NAME..      removes the hosts, and the bridge with the last of them.
 set -e
 cmd=$1; shift
@@ -29,9 +30,10 @@ add)
     fi ;;
 run)
     n=$1; shift
+    mkdir -p "/tmp/pclan-$n"; export TMPDIR="/tmp/pclan-$n"
     exec ip netns exec "$n" unshare --uts sh -c 'hostname "$0"; exec "$@"' "$n" "$@" ;;
 del)
-    for n in "$@"; do ip netns del "$n" 2>/dev/null || true; rm -rf "/etc/netns/$n" "/run/pclan/$n"; done
+    for n in "$@"; do ip netns del "$n" 2>/dev/null || true; rm -rf "/etc/netns/$n" "/run/pclan/$n" "/tmp/pclan-$n"; done
     [ -n "$(ls /run/pclan 2>/dev/null)" ] || ip netns del pclan 2>/dev/null || true ;;
 *)
     echo "usage: lan.sh add NAME [IP] | run NAME COMMAND... | del NAME..." >&2; exit 2 ;;
