@@ -327,7 +327,7 @@ Partial Public Class SendMessage
                 Dim icoAssociated As Icon
                 Dim itmNew As ListViewItem
 
-                sFileName = sFullFile.Substring(sFullFile.LastIndexOf("\") + 1)
+                sFileName = sFullFile.Substring(sFullFile.LastIndexOfAny("\/".ToCharArray) + 1)
                 ' A file name with no dot makes the Substring below throw. The empty catch then
                 ' returns False, and nothing is attached.
                 sExtension = sFullFile.Substring(sFullFile.LastIndexOf(".") + 1)
@@ -360,11 +360,11 @@ Partial Public Class SendMessage
                 itmNew.Name = sFileName
                 lvAttachment.Items.Add(itmNew)
                 Me.lvAttachment.EndUpdate()
-                ' A Y of 70 means the attachment list is not shown yet. The text box then moves
-                ' down 27 and shrinks by the list height. RemoveAttachment undoes exactly this
+                ' The text box at the list's own top means the attachment list is not shown yet.
+                ' The text box then moves down 27 and shrinks by the list height. RemoveAttachment undoes exactly this
                 ' when the list becomes empty, so the two must stay paired.
-                If Me.txtMessages.Location.Y = 70 Then
-                    Me.txtMessages.Location = New System.Drawing.Point(0, 70 + 27)
+                If Me.txtMessages.Location.Y = Me.lvAttachment.Top Then
+                    Me.txtMessages.Location = New System.Drawing.Point(0, Me.lvAttachment.Top + 27)
                     Me.txtMessages.Size = New System.Drawing.Size(Me.txtMessages.Width, Me.txtMessages.Height - Me.lvAttachment.Height)
                 End If
                 Return True
@@ -396,7 +396,7 @@ Partial Public Class SendMessage
                     ' When the last attachment is removed, the layout change made in
                     ' ShowAttachment is undone.
                     If Me.lvAttachment.Items.Count = 0 Then
-                        Me.txtMessages.Location = New System.Drawing.Point(0, 70)
+                        Me.txtMessages.Location = New System.Drawing.Point(0, Me.lvAttachment.Top)
                         Me.txtMessages.Size = New System.Drawing.Size(Me.txtMessages.Width, Me.txtMessages.Height + Me.lvAttachment.Height)
                     End If
 
