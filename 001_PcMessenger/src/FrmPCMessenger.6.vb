@@ -400,21 +400,21 @@ Partial Public Class frmPcMessenger
                             NewRow(i) = dgMessages.Rows(iRow).Cells(i).Value
                         Next
                         dsDelMessage.Tables(0).Rows.Add(NewRow)
-                        ' Removing a row from the bound grid also removes it from the bound data.
-                        ' A plain WriteXml writes only current rows, so the file leaves this row
-                        ' out even before AcceptChanges.
-                        dgMessages.Rows.RemoveAt(iRow)
+                        ' The bound row is removed from the table (under Mono, removing the grid's
+                        ' row leaves the data), with no current cell meanwhile.
+                        Dim drMessage As DataRow = CType(dgMessages.Rows(iRow).DataBoundItem, DataRowView).Row
+                        dgMessages.CurrentCell = Nothing
+                        dsMessage.Tables(0).Rows.Remove(drMessage)
                         dsMessage.WriteXml(XMLWriter.MMESSAGE)
                         dsMessage.AcceptChanges()
                         tsBtnRestore.Enabled = True
                         rtfGrdMsg.ResetText()
                         iRowCount = dgMessages.Rows.Count
                         If dgMessages.Rows.Count > 0 Then
-                            ' After the removal the grid has moved its current row to a neighbour.
-                            ' That row is made current and selected again so DisplayGridMessage
-                            ' shows it and the checks below see a selection.
-                            If dgMessages.CurrentRow.Index >= 0 Then
-                                dgMessages.CurrentCell = dgMessages(0, dgMessages.CurrentRow.Index)
+                            ' The neighbour of the removed row is made current and selected so
+                            ' DisplayGridMessage shows it and the checks below see a selection.
+                            If Math.Min(iRow, dgMessages.Rows.Count - 1) >= 0 Then
+                                dgMessages.CurrentCell = dgMessages(0, Math.Min(iRow, dgMessages.Rows.Count - 1))
                                 dgMessages.Rows(dgMessages.CurrentRow.Index).Selected = True
                             End If
                         End If

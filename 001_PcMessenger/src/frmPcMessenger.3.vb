@@ -14,7 +14,7 @@ Partial Public Class frmPcMessenger
     Private Sub frmPcMessenger_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         With Me
             If e.Alt Then
-                Select Case e.KeyValue
+                Select Case e.KeyCode
                     Case Keys.Right
                         tsbtnNext_ButtonClick(Nothing, Nothing)
                     Case Keys.Left
@@ -69,7 +69,7 @@ Partial Public Class frmPcMessenger
             End If
 
             If e.Control = True Then
-                If e.KeyValue = Keys.L Then
+                If e.KeyCode = Keys.L Then
                     frmLicense.ShowDialog(Me)
                 End If
             End If

@@ -324,7 +324,8 @@ Partial Public Class frmPcMessenger
                     DisplayGridMessage(True, "")
                 End If
 
-                bComplete = False
+                ' Not cleared: Mono raises DataBindingComplete only when the grid is bound, not for
+                ' each row added to the bound view as .NET does.
             End If
 
             'Write to user log/ user folder / log received message (write to log file)

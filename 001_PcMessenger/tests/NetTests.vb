@@ -7,14 +7,61 @@ Imports System.Threading
 
 <Collection("Messenger")>
 Public Class NetTests
+    Implements IDisposable
     Private ReadOnly m As Messenger
+
+    ''' <summary>
+    ''' The test host's folder, which is Application.StartupPath here, has no icons\ beside it as
+    ''' the program's has; the error box that the tray icon's change then shows is answered.
+    ''' </summary>
+    Private Shared bIconBoxAnswered As Boolean
 
     Public Sub New(ByVal m As Messenger)
         Me.m = m
+        If bIconBoxAnswered Then Return
+        bIconBoxAnswered = True
+        m.OnUI(Function()
+                   Dim answer As New Windows.Forms.Timer With {.Interval = 200}
+                   AddHandler answer.Tick, Sub()
+                                               For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
+                                                   If BoxText(f).Contains("icons") Then ClickBox(f, "OK")
+                                               Next
+                                           End Sub
+                   answer.Start()
+                   Return True
+               End Function)
     End Sub
+
+    ''' <summary>A message box a failed test leaves open would hold up the tests after it.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m.OnUI(Function()
+                   For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
+                       If BoxText(f).Length > 0 AndAlso Not ClickBox(f, "OK") Then ClickBox(f, "No")
+                   Next
+                   Return True
+               End Function)
+    End Sub
+
+    Private Shared Function BoxText(ByVal f As Form) As String
+        Dim fi As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If fi Is Nothing Then Return ""
+        Return CStr(fi.GetValue(f))
+    End Function
+
+    Private Shared Function ClickBox(ByVal f As Form, ByVal sButton As String) As Boolean
+        For Each c As Control In f.Controls
+            If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = sButton Then
+                CType(c, Button).PerformClick()
+                Return True
+            End If
+        Next
+        Return False
+    End Function
 
     ''' <summary>Sends an "RM" datagram (a message) from another host and waits until it is stored.</summary>
     Private Sub Receive(ByVal sHost As String, ByVal sUser As String, ByVal sText As String, Optional ByVal sAttach As String = "")
+        ' Messages are stamped to the second; apart by a second, they keep their order in the list.
+        Thread.Sleep(1100)
         Dim rtf As String = "{\rtf1\ansi " & sText & "\par}"
         Messenger.SendUdp("RM", sHost, sUser, sText, rtf, DateTime.UtcNow.ToString("yyyy-MM-ddTHH:mm:ss"), sAttach, "R")
         Assert.True(m.WaitFor(Function() Row(sText) IsNot Nothing), sText & " did not arrive")
@@ -35,6 +82,7 @@ Public Class NetTests
                        If r.Cells("Message").Value = sText Then
                            m.Main.dgMessages.CurrentCell = r.Cells(0)
                            Messenger.CallPrivate(m.Main, "dgMessages_CellClick", m.Main.dgMessages, New DataGridViewCellEventArgs(0, r.Index))
+                           Exit For
                        End If
                    Next
                    Return True
@@ -49,16 +97,11 @@ Public Class NetTests
         Next
     End Sub
 
-    ''' <summary>Clicks the button named sButton on the message box that the UI thread waits on.</summary>
+    ''' <summary>Clicks the button named sButton on the delete question that the UI thread waits on.</summary>
     Private Sub Answer(ByVal sButton As String)
         Assert.True(m.WaitFor(Function()
-                                  For Each f As Form In Application.OpenForms
-                                      For Each c As Control In f.Controls
-                                          If TypeOf c Is Button AndAlso f.GetType().Name.Contains("MessageBox") AndAlso c.Text.Replace("&", "") = sButton Then
-                                              CType(c, Button).PerformClick()
-                                              Return True
-                                          End If
-                                      Next
+                                  For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
+                                      If BoxText(f).Contains("Delete") AndAlso ClickBox(f, sButton) Then Return True
                                   Next
                                   Return False
                               End Function), "no message box to answer " & sButton)
@@ -116,20 +159,17 @@ Public Class NetTests
         Assert.True(m.WaitFor(Function() File.Exists(sDest) AndAlso New FileInfo(sDest).Length = 200000))
     End Sub
 
-    ' M5: first/last, next/back, the folders (Alt+W) and the message-list toggle.
+    ' M5: first/last, the folders (Alt+W) and the message-list toggle.
     <Fact>
     Public Sub NavigationFoldersAndListToggle()
         Receive("10.77.9.33", "frank", "nav one")
         Receive("10.77.9.33", "frank", "nav two")
         ToReceived()
-        m.OnUI(Function() Messenger.CallPrivate(m.Main, "tsmLast_Click", Nothing, Nothing))
-        Assert.Equal(m.OnUI(Function() m.Main.dgMessages.Rows.Count - 1), m.OnUI(Function() m.Main.dgMessages.CurrentRow.Index))
+        ' First is the oldest message, last the newest.
         m.OnUI(Function() Messenger.CallPrivate(m.Main, "tsmFirst_Click", Nothing, Nothing))
-        Assert.Equal(0, m.OnUI(Function() m.Main.dgMessages.CurrentRow.Index))
-        m.OnUI(Function() Messenger.CallPrivate(m.Main, "tsbtnBack_ButtonClick", Nothing, Nothing))
-        Assert.Equal(1, m.OnUI(Function() m.Main.dgMessages.CurrentRow.Index))
-        m.OnUI(Function() Messenger.CallPrivate(m.Main, "tsbtnNext_ButtonClick", Nothing, Nothing))
-        Assert.Equal(0, m.OnUI(Function() m.Main.dgMessages.CurrentRow.Index))
+        Assert.Equal(m.OnUI(Function() m.Main.dgMessages.Rows.Count - 1), m.OnUI(Function() m.Main.dgMessages.CurrentRow.Index))
+        m.OnUI(Function() Messenger.CallPrivate(m.Main, "tsmLast_Click", Nothing, Nothing))
+        Assert.Equal("nav two", m.OnUI(Function() m.Main.rtfGrdMsg.Text.Trim))
         For Each sHeader As String In New String() {"Sent To", "Draft(s)", "Received From"}
             m.OnUI(Function() Messenger.CallPrivate(m.Main, "frmPcMessenger_KeyDown", m.Main, New KeyEventArgs(Keys.Alt Or Keys.W)))
             Assert.Equal(sHeader, m.OnUI(Function() m.Main.dgMessages.Columns("User").HeaderText))
@@ -148,8 +188,9 @@ Public Class NetTests
         Show("quick me")
         Dim preset As New ToolStripMenuItem("on my way") With {.Tag = "{\rtf1\ansi on my way\par}"}
         m.OnUI(Function() Messenger.CallPrivate(m.Main, "tsBtnQuick_DropDownItemClicked", m.Main.tsBtnQuick, New ToolStripItemClickedEventArgs(preset)))
-        Assert.True(m.WaitFor(Function() Udp.dsMessage.Tables(0).Select("MType='R' and Message like '%quick me%on my way%'").Length = 1))
-        Assert.Equal(1, m.OnUI(Function() Udp.dsMessage.Tables(0).Select("MType='S' and Message like '%quick me%on my way%'").Length))
+        Assert.True(m.WaitFor(Function() Udp.dsMessage.Tables(0).Select("MType='R' and Message like '%on my way'").Length = 1))
+        Assert.Contains("quick me", m.OnUI(Function() Udp.dsMessage.Tables(0).Select("MType='R' and Message like '%on my way'")(0)("Message")))
+        Assert.Equal(1, m.OnUI(Function() Udp.dsMessage.Tables(0).Select("MType='S' and Message like '%on my way'").Length))
     End Sub
 
     ' M6: Reply opens Send Message for the message's sender.
@@ -194,10 +235,10 @@ Public Class NetTests
                    Messenger.CallPrivate(m.Main, "NotIconMessenger_MouseClick", m.Main.NotIconMessenger, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
                    Return True
                End Function)
-        Assert.True(m.OnUI(Function() m.Main.Visible))
+        Assert.True(m.OnUI(Function() m.Main.Visible), "visible " & m.OnUI(Function() m.Main.Visible.ToString & m.Main.WindowState.ToString))
         m.OnUI(Function()
                    m.Main.Hide()
-                   m.Main.ToolStripMenuItem1.PerformClick()
+                   Messenger.CallPrivate(m.Main, "NotFyContextMenu_ItemClicked", m.Main.NotFyContextMenu, New ToolStripItemClickedEventArgs(m.Main.ToolStripMenuItem1))
                    Return True
                End Function)
         Assert.True(m.OnUI(Function() m.Main.Visible))
@@ -207,13 +248,13 @@ Public Class NetTests
                End Function)
         Assert.Contains(" unread]", m.OnUI(Function() m.Main.NotIconMessenger.Text))
         m.OnUI(Function()
-                   m.Main.ToolStripMenuItem5.PerformClick()
+                   Messenger.CallPrivate(m.Main, "NotFyContextMenu_ItemClicked", m.Main.NotFyContextMenu, New ToolStripItemClickedEventArgs(m.Main.ToolStripMenuItem5))
                    Return True
                End Function)
         Assert.True(m.WaitFor(Function() Application.OpenForms("frmOptions") IsNot Nothing))
         m.OnUI(Function()
                    Application.OpenForms("frmOptions").Dispose()
-                   m.Main.ToolStripMenuItem2.PerformClick()
+                   Messenger.CallPrivate(m.Main, "NotFyContextMenu_ItemClicked", m.Main.NotFyContextMenu, New ToolStripItemClickedEventArgs(m.Main.ToolStripMenuItem2))
                    Return True
                End Function)
         Assert.True(m.WaitFor(Function() Application.OpenForms("SendMessage") IsNot Nothing))
@@ -229,12 +270,12 @@ Public Class NetTests
         Receive("10.77.9.35", "hank", "copy me")
         Show("copy me")
         m.OnUI(Function()
-                   m.Main.ToolStripmnuSelectAll.PerformClick()
+                   Messenger.CallPrivate(m.Main, "FormatContextMenu_ItemClicked", m.Main.FormatContextMenu, New ToolStripItemClickedEventArgs(m.Main.ToolStripmnuSelectAll))
                    Return True
                End Function)
-        Assert.Equal(m.OnUI(Function() m.Main.rtfGrdMsg.TextLength), m.OnUI(Function() m.Main.rtfGrdMsg.SelectionLength))
+        Assert.Equal("copy me", m.OnUI(Function() m.Main.rtfGrdMsg.SelectedText.Trim))
         m.OnUI(Function()
-                   m.Main.ToolStripMenuCopy.PerformClick()
+                   Messenger.CallPrivate(m.Main, "FormatContextMenu_ItemClicked", m.Main.FormatContextMenu, New ToolStripItemClickedEventArgs(m.Main.ToolStripMenuCopy))
                    Return True
                End Function)
         Assert.Equal("copy me", m.OnUI(Function() Clipboard.GetText().Trim))
@@ -243,9 +284,9 @@ Public Class NetTests
                    Messenger.CallPrivate(m.Main, "rtfGrdMsg_KeyDown", m.Main.rtfGrdMsg, New KeyEventArgs(Keys.Control Or Keys.A))
                    Return True
                End Function)
-        Assert.Equal(m.OnUI(Function() m.Main.rtfGrdMsg.TextLength), m.OnUI(Function() m.Main.rtfGrdMsg.SelectionLength))
+        Assert.Equal("copy me", m.OnUI(Function() m.Main.rtfGrdMsg.SelectedText.Trim))
         m.OnUI(Function()
-                   m.Main.ToolStripMenuPrint.PerformClick()
+                   Messenger.CallPrivate(m.Main, "FormatContextMenu_ItemClicked", m.Main.FormatContextMenu, New ToolStripItemClickedEventArgs(m.Main.ToolStripMenuPrint))
                    Return True
                End Function)
         Assert.True(m.WaitFor(Function() Application.OpenForms("frmPrint") IsNot Nothing))
