@@ -246,7 +246,7 @@ Public Class frmOptions
         cboGroup.DisplayMember = "Group"
         cboGroup.ValueMember = "GUser"
         cboGroup.DataSource = dvGroup
-        cboGroup.SelectedValue = -1
+        cboGroup.SelectedValue = "-1"
     End Sub
 
     ''' <summary>

@@ -69,7 +69,7 @@ Partial Public Class frmPcMessenger
             End If
 
             If e.Control = True Then
-                If e.KeyValue = Keys.L Then
+                If e.KeyCode = Keys.L Then
                     frmLicense.ShowDialog(Me)
                 End If
             End If

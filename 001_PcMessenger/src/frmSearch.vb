@@ -11,7 +11,7 @@ Public Class frmSearch
     End Sub
 
     Private Sub frmSearch_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        If e.Alt = True AndAlso e.KeyValue = Keys.P Then
+        If e.Alt = True AndAlso e.KeyCode = Keys.P Then
             If dgMessages.DataSource IsNot Nothing AndAlso dgMessages.SelectedRows.Count > 0 Then
                 Dim Msg As DataGridViewCell = dgMessages.Item("RMSG", dgMessages.CurrentRow.Index)
                 Dim OpenForm As frmPrint = CType(Application.OpenForms.Item("frmPrint"), frmPrint)
@@ -42,7 +42,7 @@ Public Class frmSearch
             Dim s As String
             dsFinalData = New DataSet
 
-            If Udp.bSentMsg = True Or Udp.bReceived = True Then
+            If Udp.bSentMsg = True Or Udp.bIncominMsg = True Then
                 If Directory.Exists(Udp.sFileLocation) Then
                     For Each s In Directory.GetFiles(Udp.sFileLocation, "pclog*.xml") 'Get All File name 
                         If bFirst = 0 Then
