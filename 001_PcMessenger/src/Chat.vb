@@ -122,6 +122,9 @@ Public Class Chat
         txtConversation.SelectionStart = txtConversation.TextLength + 1
         txtConversation.SelectedText = sUser & " : "
         txtConversation.SelectedRtf = sRtf & Chr(13) & Chr(10)
+        ' Mono lays the inserted lines over the last one until the whole text is read again.
+        txtConversation.Rtf = txtConversation.Rtf
+        txtConversation.SelectionStart = txtConversation.TextLength
         txtConversation.ScrollToCaret()
     End Sub
 

@@ -141,7 +141,7 @@ Public Class Conference
         Try
             If UCase(RecUniqueId) = UCase(_LocUniqueId) Then
                 If Status = "ACF" Or Status = "RACF" Then
-                    If lvConnected.Items.ContainsKey(RemoteHost) = False Then
+                    If lvConnected.Items.ContainsKey(RemoteHost) = False And RemoteHost <> Udp._LocalMachine Then
                         Dim Item As ListViewItem = lvConnected.FindItemWithText(RemoteUser)
                         If Not Item Is Nothing Then
                             Item.Text = XMLWriter.SetUser(RemoteUser, Item.Name)
@@ -190,6 +190,9 @@ Public Class Conference
             txtConversation.SelectionStart = txtConversation.TextLength + 1
             txtConversation.SelectedText = RemoteUser & " : "
             txtConversation.SelectedRtf = data & Chr(13) & Chr(10)
+            ' Mono lays the inserted lines over the last one until the whole text is read again.
+            txtConversation.Rtf = txtConversation.Rtf
+            txtConversation.SelectionStart = txtConversation.TextLength
             txtConversation.ScrollToCaret()
         End If
     End Sub
@@ -215,11 +218,15 @@ Public Class Conference
 
                 _sOutgoingMessage = "CM" & Udp.SPL & Udp._LocalMachine & Udp.SPL & Udp._LocalUser & Udp.SPL & _
                                    Trim(txtMessages.Rtf) & Udp.SPL & _LocUniqueId
-                Udp.startUDPSend(_sOutgoingMessage, "", True)
+                For Each Item As ListViewItem In lvConnected.Items
+                    Udp.startUDPSend(_sOutgoingMessage, Item.Name, True)
+                Next
 
                 txtConversation.SelectionStart = txtConversation.TextLength + 1
                 txtConversation.SelectedText = Udp._LocalUser & " : "
                 txtConversation.SelectedRtf = txtMessages.Rtf & Chr(13) & Chr(10)
+                txtConversation.Rtf = txtConversation.Rtf
+                txtConversation.SelectionStart = txtConversation.TextLength
                 txtMessages.ResetText()
                 txtConversation.ScrollToCaret()
                 txtMessages.Focus()
@@ -301,7 +308,7 @@ Public Class Conference
         Try
             If SendFileDlg.ShowDialog = Windows.Forms.DialogResult.OK Then
                 _sPath = SendFileDlg.FileName
-                flName = _sPath.Substring(_sPath.LastIndexOf("\") + 1)
+                flName = Path.GetFileName(_sPath)
                 flInfo = New FileInfo(_sPath)
                 FileSize = flInfo.Length
                 flInfo = Nothing

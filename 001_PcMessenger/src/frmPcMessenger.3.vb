@@ -106,13 +106,13 @@ Partial Public Class frmPcMessenger
 
     ''' <summary>
     ''' This runs on its own thread with its own message loop, so each chat window has a separate UI
-    ''' thread. Application.Run returns only when the chat form closes.
+    ''' thread. Application.Run returns only when the chat form closes (under Mono, ExitThread after it
+    ''' would end the main window's loop).
     ''' </summary>
     Private Sub OpenChatWindow(ByVal data As Object)
         Try
             Application.EnableVisualStyles()
             Application.Run(New Chat(data(0), data(1), data(2), data(3), data(4)))
-            Application.ExitThread()
         Catch ex As Exception
             Throw ex
         End Try
@@ -271,7 +271,6 @@ Partial Public Class frmPcMessenger
         Try
             ' data(2), the message, is not passed to Conference.
             Application.Run(New Conference(data(0), data(1), data(3)))
-            Application.ExitThread()
         Catch ex As Exception
             Throw ex
         End Try
