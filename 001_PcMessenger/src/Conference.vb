@@ -187,13 +187,16 @@ Public Class Conference
     Private Sub ConferenceMessageReceived(ByVal data As String, ByVal RemoteUser As String, _
                                            ByVal RecUniqueId As String)
         If UCase(RecUniqueId) = UCase(_LocUniqueId) Then
-            txtConversation.SelectionStart = txtConversation.TextLength + 1
-            txtConversation.SelectedText = RemoteUser & " : "
-            txtConversation.SelectedRtf = data & Chr(13) & Chr(10)
-            ' Mono lays the inserted lines over the last one until the whole text is read again.
-            txtConversation.Rtf = txtConversation.Rtf
-            txtConversation.SelectionStart = txtConversation.TextLength
-            txtConversation.ScrollToCaret()
+            ' This runs on the listener thread; the text is changed on the window's own thread.
+            Me.BeginInvoke(New MethodInvoker(Sub()
+                                                 txtConversation.SelectionStart = txtConversation.TextLength + 1
+                                                 txtConversation.SelectedText = RemoteUser & " : "
+                                                 txtConversation.SelectedRtf = data & Chr(13) & Chr(10)
+                                                 ' Mono lays the inserted lines over the last one until the whole text is read again.
+                                                 txtConversation.Rtf = txtConversation.Rtf
+                                                 txtConversation.SelectionStart = txtConversation.TextLength
+                                                 txtConversation.ScrollToCaret()
+                                             End Sub))
         End If
     End Sub
 

@@ -93,7 +93,7 @@ Public Class ChatTests
     End Sub
 
     <Fact>
-    Public Sub AConferenceListsWhoAcceptsShowsTheirMessagesAndWhoLeaves()
+    Public Sub AConferenceListsWhoAcceptsShowsTheirMessagesAndWhoLeavesOrLogsOut()
         Dim id As String = "15122026090001"
         Dim conf As Conference = m.OnUI(Function()
                                            Dim f As New Conference(id)
@@ -103,6 +103,8 @@ Public Class ChatTests
         Dim users As ListView = CType(Messenger.Control(conf, "lvConnected"), ListView)
         Messenger.SendUdp("AC", "10.77.9.5", "erin", "ACF", id)
         Messenger.SendUdp("AC", "10.77.9.4", "fred", "DCF", id)
+        Messenger.SendUdp("AC", "10.77.9.3", "gus", "ACF", id)
+        Messenger.SendUdp("LO", "10.77.9.3", "gus")
         ' This host's own acceptance comes back by multicast: it is not a member of its own list.
         Messenger.SendUdp("AC", Udp._LocalMachine, Udp._LocalUser, "ACF", id)
         Messenger.SendUdp("CM", "10.77.9.5", "erin", Rtf("hi all"), id)
@@ -111,6 +113,7 @@ Public Class ChatTests
         Dim text As String = Conversation(conf)
         Assert.Contains("erin has joined the conference.", text)
         Assert.Contains("fred has decliend to join.", text)
+        Assert.Contains("gus has left the conference.", text)
         Assert.DoesNotContain("elsewhere", text)
         Assert.Equal({"10.77.9.5"}, m.OnUI(Function() users.Items.Cast(Of ListViewItem)().Select(Function(i) i.Name).ToArray()))
         Messenger.SendUdp("OC", "10.77.9.5", "erin", id)
