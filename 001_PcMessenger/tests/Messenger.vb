@@ -14,6 +14,10 @@ Public Class Messenger
     Public Main As frmPcMessenger
 
     Public Sub New()
+        ' The program's folder is the tests' folder; ShowUnReadMessage finds the tray icons beside
+        ' the program that runs the tests.
+        XMLWriter._StartupPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
+        My.Computer.FileSystem.CopyDirectory(XMLWriter._StartupPath & "/icons", Application.StartupPath & "/icons", True)
         If File.Exists(XMLWriter._CUserPath & "\XML\Settings\Profile.xml") Then File.Delete(XMLWriter._CUserPath & "\XML\Settings\Profile.xml")
         Dim ready As New ManualResetEvent(False)
         Dim ui As New Thread(Sub()
