@@ -161,6 +161,8 @@ Partial Public Class frmPcMessenger
 
                     If (IsNothing(xmlDr) = False) Then
 
+                        ' Mono centres a CenterScreen form after Load, over the restored place.
+                        Me.StartPosition = FormStartPosition.Manual
                         Me.Location = New Point(xmlDr("X"), xmlDr("Y"))
                         Me.Size = New Size(xmlDr("WIDTH"), xmlDr("HEIGHT"))
                         ' The SPLDISTANCE column holds the window state, not a splitter position;
