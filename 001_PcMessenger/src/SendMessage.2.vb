@@ -64,6 +64,9 @@ Partial Public Class SendMessage
             ElseIf rdoMulti.Checked Then
                 ' The string is reset so that a send attempted earlier adds nothing to it.
                 _sSelectdMachine = ""
+                ' The ticks of a still open frmMulti are taken as its closing would hand them back.
+                Dim omulti As frmMulti = Application.OpenForms("frmMulti")
+                If Not IsNothing(omulti) Then AddListValue(omulti.lvGroups.Items, omulti.lvUsers.Items)
                 For Each item As ListViewItem In lvUHidden.CheckedItems
                     ' User entries are built as "user\host|" because lvUHidden items carry the
                     ' host as Name and the user as Text. Group entries contribute only their Name.
@@ -172,8 +175,10 @@ Partial Public Class SendMessage
                 End If
                 Udp.dsMessage.Tables(0).Rows(Udp._DraftmsgID).Delete()
                 ' AcceptChanges removes the deleted row from the table, so the indexes of the rows
-                ' after it shift down by one.
+                ' after it shift down by one. The file is written so the draft stays gone after a
+                ' restart.
                 Udp.dsMessage.AcceptChanges()
+                Udp.dsMessage.WriteXml(XMLWriter.MMESSAGE)
             End If
             ' The shared RTF buffer is cleared so the next send starts empty.
             UploadFile.sTcpRTFSnd = ""

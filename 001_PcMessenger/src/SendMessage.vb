@@ -295,6 +295,9 @@ SpellEnd:
                     XMLWriter.WriteToScreenSettings(Udp._LocalUser, Location.X, Location.Y, ClientSize.Width, ClientSize.Height, 0, "MChat")
                 End If
                 If Not IsNothing(Me.ofrm) Then ofrm.Close()
+                ' Under Mono an owned frmMulti outlives this window, and closing it later would find
+                ' no owner to hand its lists to.
+                If Not IsNothing(Application.OpenForms("frmMulti")) Then Application.OpenForms("frmMulti").Close()
                 ' Removing the handlers stops Udp's login and logout events from reaching a closed
                 ' form.
                 RemoveHandler Udp.UserLogIn, AddressOf UserLogIn
