@@ -4,19 +4,25 @@ Imports System.Reflection
 
 <Collection("Messenger")>
 Public Class SendTests
+    Implements IDisposable
     Private ReadOnly m As Messenger
     Private Shared ReadOnly boxes As New List(Of String)
-    Private Shared answerer As Windows.Forms.Timer
+    Private ReadOnly answerer As Windows.Forms.Timer
 
     Public Sub New(ByVal m As Messenger)
         Me.m = m
         ' The program's files (dictionaries, draft, Sent and Inbox folders) lie beside
         ' PcMessenger.exe where the build puts it, not beside the test host.
         XMLWriter._StartupPath = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(New Uri(GetType(Messenger).Assembly.CodeBase).LocalPath), "..", "..", "..", "..", "src", "bin", "Debug", "net48"))
-        If answerer Is Nothing Then
-            answerer = m.OnUI(Function() New Windows.Forms.Timer With {.Interval = 200, .Enabled = True})
-            AddHandler answerer.Tick, AddressOf CloseMessageBoxes
-        End If
+        answerer = m.OnUI(Function() New Windows.Forms.Timer With {.Interval = 200, .Enabled = True})
+        AddHandler answerer.Tick, AddressOf CloseMessageBoxes
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m.OnUI(Function()
+                   answerer.Dispose()
+                   Return True
+               End Function)
     End Sub
 
     ''' <summary>Reads and closes each message box, as a user answers it, so that none blocks the UI thread.</summary>
@@ -118,7 +124,7 @@ Public Class SendTests
     <Fact>
     Public Sub MessageToAGroupReachesItsUsers()
         If File.Exists(XMLWriter.MGROUP) Then File.Delete(XMLWriter.MGROUP)
-        XMLWriter.WriteToGroupFile("", "Team", Messenger.UserName & "\" & Udp._LocalMachine & "|")
+        XMLWriter.WriteToGroupFile("", "Everyone", Messenger.UserName & "\" & Udp._LocalMachine & "|")
         Dim text As String = "to the group " & Guid.NewGuid.ToString("N")
         Dim f As SendMessage = Open(text)
         Assert.Empty(Said(Sub()
@@ -126,6 +132,7 @@ Public Class SendTests
                               f.tscboUsers.SelectedIndex = 0
                               Handler(f, "tsbtnSend_Buttonclick")
                           End Sub))
+        File.Delete(XMLWriter.MGROUP)
         Assert.Equal(Udp._LocalMachine, Rows("S", text).Single()("RHost"))
         Assert.True(m.WaitFor(Function() Udp.dsMessage.Tables(0).Select("MType='R' AND Message='" & text & "'").Length = 1))
     End Sub
