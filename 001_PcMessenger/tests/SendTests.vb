@@ -11,9 +11,6 @@ Public Class SendTests
 
     Public Sub New(ByVal m As Messenger)
         Me.m = m
-        ' The program's files (dictionaries, draft, Sent and Inbox folders) lie beside
-        ' PcMessenger.exe where the build puts it, not beside the test host.
-        XMLWriter._StartupPath = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(New Uri(GetType(Messenger).Assembly.CodeBase).LocalPath), "..", "..", "..", "..", "src", "bin", "Debug", "net48"))
         answerer = m.OnUI(Function() New Windows.Forms.Timer With {.Interval = 200, .Enabled = True})
         AddHandler answerer.Tick, AddressOf CloseMessageBoxes
     End Sub
