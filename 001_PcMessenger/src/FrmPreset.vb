@@ -335,7 +335,7 @@ Public Class FrmPreset
                 End If
             End If
             If e.Alt = True Then
-                Select Case e.KeyValue
+                Select Case e.KeyCode
                     Case 66 'B
                         ' A direct call does not toggle a CheckOnClick button, so the check is
                         ' flipped by hand first.

@@ -344,7 +344,7 @@ SpellEnd:
 
         ' The toggle's Checked state is flipped before its handler runs, as a real click would.
         If e.Alt Then
-            Select Case e.KeyValue
+            Select Case e.KeyCode
                 Case Keys.B                             'Alt+B
                     tsbtnBold.Checked = Not (tsbtnBold.Checked)
                     tsbtnBold_Click(Nothing, Nothing)
