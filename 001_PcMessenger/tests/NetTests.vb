@@ -338,8 +338,17 @@ Public Class NetTests
             Next
         End Using
         Dim sDest As String = XMLWriter._StartupPath & "\Receive\split-name.txt"
-        Assert.True(m.WaitFor(Function() File.Exists(sDest) AndAlso File.ReadAllText(sDest) = "file body"))
+        Assert.True(m.WaitFor(Function() File.Exists(sDest) AndAlso Holds(sDest, "file body")))
     End Sub
+
+    ' The receiver may still hold the file open; Mono refuses a read until it lets go.
+    Private Shared Function Holds(ByVal sPath As String, ByVal sText As String) As Boolean
+        Try
+            Return File.ReadAllText(sPath) = sText
+        Catch ex As IOException
+            Return False
+        End Try
+    End Function
 
     ' Receivers: a datagram with too few fields is dropped and the UDP listener goes on.
     <Fact>
