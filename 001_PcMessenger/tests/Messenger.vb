@@ -42,9 +42,11 @@ Public Class Messenger
         Assert.True(ready.WaitOne(60000), "the main window did not open")
     End Sub
 
-    ''' <summary>Runs f on the main window's thread.</summary>
+    ''' <summary>Runs f on the main window's thread; a test fails rather than waits on it for ever.</summary>
     Public Function OnUI(Of T)(ByVal f As Func(Of T)) As T
-        Return CType(Main.Invoke(f), T)
+        Dim r As IAsyncResult = Main.BeginInvoke(f)
+        If Not r.AsyncWaitHandle.WaitOne(30000) Then Throw New TimeoutException("the main window's thread is held up, by a message box or a hang")
+        Return CType(Main.EndInvoke(r), T)
     End Function
 
     ''' <summary>Waits up to 15 s for a condition read on the main window's thread.</summary>

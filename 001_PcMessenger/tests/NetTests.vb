@@ -67,11 +67,9 @@ Public Class NetTests
         Assert.True(m.WaitFor(Function() Row(sText) IsNot Nothing), sText & " did not arrive")
     End Sub
 
+    ' The stored row of sText, read on the main window's thread, which writes the table.
     Private Function Row(ByVal sText As String) As DataRow
-        For Each r As DataRow In Udp.dsMessage.Tables(0).Select("Message = '" & sText & "'")
-            Return r
-        Next
-        Return Nothing
+        Return m.OnUI(Function() Udp.dsMessage.Tables(0).Select("Message = '" & sText & "'").FirstOrDefault())
     End Function
 
     ''' <summary>Shows the received message sText as a click on its row does.</summary>
