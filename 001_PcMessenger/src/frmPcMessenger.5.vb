@@ -397,7 +397,8 @@ Private Sub rtfGrdMsg_KeyPress(ByVal sender As Object, ByVal e As System.Windows
                     Try
                         Diagnostics.Process.Start(String.Concat("", sPath, ""))
                     Catch exp As Exception
-                        Process.Start("explorer.exe", XMLWriter._StartupPath & "\Receive")
+                        ' Mono starts no program for a data file (Access denied); xdg-open opens it.
+                        Process.Start("xdg-open", """" & sPath.Replace("\", "/") & """")
                     End Try
 
 

@@ -209,6 +209,48 @@ Public Class NetTests
                End Function)
     End Sub
 
+    ' M5: Back/Next, previous/next from the same sender and previous/next unread over three messages.
+    <Fact>
+    Public Sub BackNextSenderAndUnreadNavigation()
+        Receive("10.77.9.37", "lena", "walk one")
+        Receive("10.77.9.38", "mike", "walk two")
+        Receive("10.77.9.37", "lena", "walk three")
+        ToReceived()
+        ' With the message list hidden (no row displayed), Mono's grid cannot move its current row.
+        If m.OnUI(Function() m.Main.spltMain.IsSplitterFixed) Then m.OnUI(Function() Messenger.CallPrivate(m.Main, "tsbtnView_ButtonClick", Nothing, Nothing))
+        Dim walk = Function(sHandler As String) m.OnUI(Function()
+                                                           Messenger.CallPrivate(m.Main, sHandler, Nothing, Nothing)
+                                                           Return m.Main.rtfGrdMsg.Text.Trim
+                                                       End Function)
+        Assert.Equal("walk three", walk("tsmLast_Click"))
+        Assert.Equal("walk two", walk("tsmPrevUnread_Click"))
+        Assert.Equal("walk one", walk("tsbtnBack_ButtonClick"))
+        Assert.Equal("walk two", walk("tsbtnNext_ButtonClick"))
+        Assert.Equal("walk three", walk("tsbtnNext_ButtonClick"))
+        Assert.Equal("walk one", walk("tsmMsgFrom_Click"))
+        Assert.Equal("walk three", walk("tsmNextFrom_Click"))
+        m.OnUI(Function()
+                   Row("walk three")("RMark") = "0"
+                   Return True
+               End Function)
+        Assert.Equal("walk one", walk("tsmMsgFrom_Click"))
+        Assert.Equal("walk three", walk("tsmNextUnread_Click"))
+    End Sub
+
+    ' M18/M20/M21: the tray menu's About... and License... open their dialogs.
+    <Fact>
+    Public Sub TrayMenuOpensAboutAndLicense()
+        For Each item As ToolStripItem In New ToolStripItem() {m.Main.ToolStripMenuItem3, m.Main.ToolStripMenuItem6}
+            Dim sForm As String = If(item Is m.Main.ToolStripMenuItem3, "About", "frmLicense")
+            m.Main.BeginInvoke(New MethodInvoker(Sub() Messenger.CallPrivate(m.Main, "NotFyContextMenu_ItemClicked", m.Main.NotFyContextMenu, New ToolStripItemClickedEventArgs(item))))
+            Assert.True(m.WaitFor(Function() Application.OpenForms(sForm) IsNot Nothing), sForm)
+            m.OnUI(Function()
+                       Application.OpenForms(sForm).Close()
+                       Return True
+                   End Function)
+        Next
+    End Sub
+
     ' M7: delete asks first; No keeps the message, Yes removes it; Restore brings it back.
     <Fact>
     Public Sub DeleteAsksAndRestoreBringsTheMessageBack()

@@ -201,6 +201,46 @@ Public Class SendTests
         Close(f)
     End Sub
 
+    ' M9: the Spelling options (dictionary, ignore uppercase / numbers / internet addresses, the
+    ' custom dictionary) change what the check finds.
+    <Fact>
+    Public Sub SpellingOptionsChangeWhatTheCheckFinds()
+        Const sText As String = "colour NASAX abc123 www.foo.com hola"
+        XMLWriter.WriteToDictionarySettings("DICTIONARY", False, False, False, True, True, True, "", False, True, False)
+        Assert.Equal(New String() {"colour", "NASAX", "hola"}, Found(sText))
+        XMLWriter.WriteToDictionarySettings("DICTIONARY", False, False, True, False, False, True, "", True, False, False)
+        Assert.Equal("abc123 www com hola", String.Join(" ", Found(sText)))
+        XMLWriter.WriteToDictionarySettings("DICTIONARY", False, False, True, True, True, True, "", False, False, True)
+        Assert.Equal(New String() {"colour"}, Found(sText))
+        Dim sCustom As String = Udp._strDcDict & "\PcMessenger\Spelling\custom.dic"
+        Dim sWords As String = File.ReadAllText(sCustom)
+        File.WriteAllText(sCustom, "colour" & vbCrLf)
+        Try
+            Assert.Empty(Found(sText))
+        Finally
+            File.WriteAllText(sCustom, sWords)
+        End Try
+    End Sub
+
+    ''' <summary>The words the spell check of sText shows, each ignored in turn.</summary>
+    Private Function Found(ByVal sText As String) As String()
+        Dim f As SendMessage = Open(sText)
+        Dim words As New List(Of String)
+        Dim t As Windows.Forms.Timer = m.OnUI(Function() New Windows.Forms.Timer With {.Interval = 200, .Enabled = True})
+        AddHandler t.Tick, Sub()
+                               Dim d As Form = Application.OpenForms("frmSpellChecker")
+                               If d Is Nothing Then Return
+                               words.Add(Messenger.Control(d, "txtBadWord").Text)
+                               Messenger.Click(d, "btnIgnore")
+                           End Sub
+        Assert.Empty(Said(Sub()
+                              Handler(f, "tsbtnSpellCheck_Click")
+                              t.Dispose()
+                          End Sub))
+        Close(f)
+        Return words.ToArray
+    End Function
+
     ' A right-click on a misspelled word lists its suggestions; choosing one replaces the word.
     <Fact>
     Public Sub RightClickSuggestionReplacesTheWord()
