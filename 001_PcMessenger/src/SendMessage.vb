@@ -228,6 +228,9 @@ Partial Public Class SendMessage
             Else
                 oSpell.CheckSpellingAsYouType = True
                 oSpell.IgnoreWordsInUppercase = False
+                ' Before the first settings are saved the US dictionary checks the text.
+                oSpell.OpenDictionary(strDDict)
+                oSpell.LinkedTextControl = txtMessages
             End If
 
             AddHandler oSpell.OnCustomDialog, AddressOf SC_OnCustomDialog

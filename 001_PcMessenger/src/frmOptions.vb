@@ -747,7 +747,8 @@ Public Class frmOptions
 
     Private Sub btnAddNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddNew.Click
         ' Always opens the default custom.dic, whatever path txtDPath holds.
-        Process.Start("notepad.exe", _strDcDict & "\PcMessenger\Spelling\custom.dic")
+        ' notepad.exe is not there under Mono; xdg-open opens the file in the desktop's editor.
+        Process.Start("xdg-open", """" & (_strDcDict & "\PcMessenger\Spelling\custom.dic").Replace("\", "/") & """")
 
     End Sub
 

@@ -222,6 +222,18 @@ Public Class SendTests
         End Try
     End Sub
 
+    ' M9: before any settings are saved (no Settings.xml) the check still finds misspelled words.
+    <Fact>
+    Public Sub SpellCheckWorksBeforeSettingsAreSaved()
+        Dim sSaved As String = XMLWriter.MUSER & ".fin"
+        If File.Exists(XMLWriter.MUSER) Then File.Move(XMLWriter.MUSER, sSaved)
+        Try
+            Assert.Equal(New String() {"speling"}, Found("a speling test"))
+        Finally
+            If File.Exists(sSaved) Then File.Copy(sSaved, XMLWriter.MUSER, True) : File.Delete(sSaved)
+        End Try
+    End Sub
+
     ''' <summary>The words the spell check of sText shows, each ignored in turn.</summary>
     Private Function Found(ByVal sText As String) As String()
         Dim f As SendMessage = Open(sText)
