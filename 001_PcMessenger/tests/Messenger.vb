@@ -44,6 +44,7 @@ Public Class Messenger
 
     ''' <summary>Runs f on the main window's thread; a test fails rather than waits on it for ever.</summary>
     Public Function OnUI(Of T)(ByVal f As Func(Of T)) As T
+        If Not Main.InvokeRequired Then Return f()
         Dim r As IAsyncResult = Main.BeginInvoke(f)
         If Not r.AsyncWaitHandle.WaitOne(30000) Then Throw New TimeoutException("the main window's thread is held up, by a message box or a hang")
         Return CType(Main.EndInvoke(r), T)

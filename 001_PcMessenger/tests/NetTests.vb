@@ -89,6 +89,8 @@ Public Class NetTests
 
     ''' <summary>Switches to the Received folder as Alt+W does.</summary>
     Private Sub ToReceived()
+        ' With the message list hidden (no row displayed), Mono's grid cannot move its current row.
+        If m.OnUI(Function() m.Main.spltMain.IsSplitterFixed) Then m.OnUI(Function() Messenger.CallPrivate(m.Main, "tsbtnView_ButtonClick", Nothing, Nothing))
         For i As Integer = 1 To 3
             If m.OnUI(Function() m.Main.dgMessages.Columns("User").HeaderText) = "Received From" Then Exit Sub
             m.OnUI(Function() Messenger.CallPrivate(m.Main, "frmPcMessenger_KeyDown", m.Main, New KeyEventArgs(Keys.Alt Or Keys.W)))
@@ -163,9 +165,9 @@ Public Class NetTests
         Receive("10.77.9.33", "frank", "nav one")
         Receive("10.77.9.33", "frank", "nav two")
         ToReceived()
-        ' First is the oldest message, last the newest.
+        ' First is the oldest message (others of the same second may stand beside it), last the newest.
         m.OnUI(Function() Messenger.CallPrivate(m.Main, "tsmFirst_Click", Nothing, Nothing))
-        Assert.Equal(m.OnUI(Function() m.Main.dgMessages.Rows.Count - 1), m.OnUI(Function() m.Main.dgMessages.CurrentRow.Index))
+        Assert.Equal(m.OnUI(Function() m.Main.dgMessages("DateAndTime", m.Main.dgMessages.Rows.Count - 1).Value), m.OnUI(Function() m.Main.dgMessages("DateAndTime", m.Main.dgMessages.CurrentRow.Index).Value))
         m.OnUI(Function() Messenger.CallPrivate(m.Main, "tsmLast_Click", Nothing, Nothing))
         Assert.Equal("nav two", m.OnUI(Function() m.Main.rtfGrdMsg.Text.Trim))
         For Each sHeader As String In New String() {"Sent To", "Draft(s)", "Received From"}
@@ -214,8 +216,6 @@ Public Class NetTests
         Receive("10.77.9.38", "mike", "walk two")
         Receive("10.77.9.37", "lena", "walk three")
         ToReceived()
-        ' With the message list hidden (no row displayed), Mono's grid cannot move its current row.
-        If m.OnUI(Function() m.Main.spltMain.IsSplitterFixed) Then m.OnUI(Function() Messenger.CallPrivate(m.Main, "tsbtnView_ButtonClick", Nothing, Nothing))
         Dim walk = Function(sHandler As String) m.OnUI(Function()
                                                            Messenger.CallPrivate(m.Main, sHandler, Nothing, Nothing)
                                                            Return m.Main.rtfGrdMsg.Text.Trim
