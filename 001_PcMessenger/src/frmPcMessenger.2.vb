@@ -110,11 +110,7 @@ Partial Public Class frmPcMessenger
     ''' </summary>
     Private Sub SetSettings(ByVal sRemoteUser As String)
         Try
-            If bPopup Or bRecMsg Then
-                Me.Show()
-                If Me.WindowState = FormWindowState.Minimized Then Me.WindowState = m_windowState
-                Me.Activate()
-            End If
+            If bPopup Or bRecMsg Then RestoreFromTray()
             If bSound Then My.Computer.Audio.Play(sSound.Substring(sSound.IndexOf("|") + 1))
         Catch ex As Exception
             XMLWriter.WriteToLogFile(_LocalUser, sRemoteUser, FormatDateTime(Now, DateFormat.GeneralDate), ex.Message, "MAIN")
