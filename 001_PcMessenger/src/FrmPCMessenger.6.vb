@@ -291,6 +291,9 @@ Partial Public Class frmPcMessenger
             ' With the splitter fixed at the full height of lvConnected, the message list is
             ' hidden, and the tooltip then offers to show it.
             spltMain.SplitterDistance = lvConnected.Height
+            ' Mono's grid cannot move its current row while no row fits in it, so the hidden list
+            ' keeps room for its header and rows below the splitter, where they are not seen.
+            dgMessages.MinimumSize = New Size(0, dgMessages.ColumnHeadersHeight + 2 * dgMessages.RowTemplate.Height)
             tsbtnView.ToolTipText = "Show Message List"
         End If
         ShowHideAttachmenList()

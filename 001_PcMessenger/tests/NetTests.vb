@@ -89,8 +89,8 @@ Public Class NetTests
 
     ''' <summary>Switches to the Received folder as Alt+W does.</summary>
     Private Sub ToReceived()
-        ' With the message list hidden (no row displayed), Mono's grid cannot move its current row.
-        If m.OnUI(Function() m.Main.spltMain.IsSplitterFixed) Then m.OnUI(Function() Messenger.CallPrivate(m.Main, "tsbtnView_ButtonClick", Nothing, Nothing))
+        ' The message list is hidden, as the program starts.
+        If Not m.OnUI(Function() m.Main.spltMain.IsSplitterFixed) Then m.OnUI(Function() Messenger.CallPrivate(m.Main, "tsbtnView_ButtonClick", Nothing, Nothing))
         For i As Integer = 1 To 3
             If m.OnUI(Function() m.Main.dgMessages.Columns("User").HeaderText) = "Received From" Then Exit Sub
             m.OnUI(Function() Messenger.CallPrivate(m.Main, "frmPcMessenger_KeyDown", m.Main, New KeyEventArgs(Keys.Alt Or Keys.W)))
