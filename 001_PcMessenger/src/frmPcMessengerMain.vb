@@ -344,6 +344,9 @@ Partial Public Class frmPcMessenger
                 End If
 
             End If
+            ' The tray icon is taken down first: under Mono, one left to the finalizer held the exit
+            ' back for 40 seconds.
+            NotIconMessenger.Visible = False
             ' ExitThread ends this form's message loop; Exit then closes any other forms.
             System.Windows.Forms.Application.ExitThread()
             Application.Exit()
