@@ -51,7 +51,7 @@ Public Class Chat
             If _bFile Then
                 SetConversationText(Color.Red, _sMessage.Split("|")(0) & ", file copied successfully.")
             ElseIf _sMessage <> "" Then
-                AddMessage(_sRemoteUser, _sMessage)
+                AddMessage(txtConversation, _sRemoteUser, _sMessage)
             End If
         Catch ex As Exception
             ShowError(ex.Message, MsgBoxStyle.Critical)
@@ -99,7 +99,7 @@ Public Class Chat
     Private Sub MessageReceived(ByVal data As String, ByVal RemoteUser As String, ByVal RecUniqueId As String)
         Try
             If IsMyId(RecUniqueId) Then
-                Me.BeginInvoke(New Action(Of String, String)(AddressOf AddMessage), RemoteUser, data)
+                Me.BeginInvoke(New Action(Of RichTextBox, String, String)(AddressOf AddMessage), txtConversation, RemoteUser, data)
             End If
         Catch ex As InvalidOperationException
             ' The window is closing.
@@ -118,7 +118,10 @@ Public Class Chat
         End Try
     End Sub
 
-    Private Sub AddMessage(ByVal sUser As String, ByVal sRtf As String)
+    ''' <summary>
+    ''' Adds "user : " and the RTF text to a conversation box, of a chat or of a Conference.
+    ''' </summary>
+    Friend Shared Sub AddMessage(ByVal txtConversation As RichTextBox, ByVal sUser As String, ByVal sRtf As String)
         txtConversation.SelectionStart = txtConversation.TextLength + 1
         txtConversation.SelectedText = sUser & " : "
         txtConversation.SelectedRtf = sRtf & Chr(13) & Chr(10)
@@ -148,7 +151,7 @@ Public Class Chat
             Udp.startUDPSend("OM" & Udp.SPL & Udp._LocalMachine & Udp.SPL & Udp._LocalUser & Udp.SPL & _
                              Trim(txtMessages.Rtf) & Udp.SPL & _LocUniqueId, _sRemoteHost, _sRemoteUser)
 
-            AddMessage(Udp._LocalUser, txtMessages.Rtf)
+            AddMessage(txtConversation, Udp._LocalUser, txtMessages.Rtf)
             txtMessages.ResetText()
             txtMessages.Focus()
         Catch ex As Exception

@@ -188,15 +188,7 @@ Public Class Conference
                                            ByVal RecUniqueId As String)
         If UCase(RecUniqueId) = UCase(_LocUniqueId) Then
             ' This runs on the listener thread; the text is changed on the window's own thread.
-            Me.BeginInvoke(New MethodInvoker(Sub()
-                                                 txtConversation.SelectionStart = txtConversation.TextLength + 1
-                                                 txtConversation.SelectedText = RemoteUser & " : "
-                                                 txtConversation.SelectedRtf = data & Chr(13) & Chr(10)
-                                                 ' Mono lays the inserted lines over the last one until the whole text is read again.
-                                                 txtConversation.Rtf = txtConversation.Rtf
-                                                 txtConversation.SelectionStart = txtConversation.TextLength
-                                                 txtConversation.ScrollToCaret()
-                                             End Sub))
+            Me.BeginInvoke(New Action(Of RichTextBox, String, String)(AddressOf Chat.AddMessage), txtConversation, RemoteUser, data)
         End If
     End Sub
 
@@ -225,13 +217,8 @@ Public Class Conference
                     Udp.startUDPSend(_sOutgoingMessage, Item.Name, True)
                 Next
 
-                txtConversation.SelectionStart = txtConversation.TextLength + 1
-                txtConversation.SelectedText = Udp._LocalUser & " : "
-                txtConversation.SelectedRtf = txtMessages.Rtf & Chr(13) & Chr(10)
-                txtConversation.Rtf = txtConversation.Rtf
-                txtConversation.SelectionStart = txtConversation.TextLength
+                Chat.AddMessage(txtConversation, Udp._LocalUser, txtMessages.Rtf)
                 txtMessages.ResetText()
-                txtConversation.ScrollToCaret()
                 txtMessages.Focus()
             End If
         Catch ex As Exception
