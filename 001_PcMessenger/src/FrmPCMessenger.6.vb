@@ -416,10 +416,8 @@ Partial Public Class frmPcMessenger
                         If dgMessages.Rows.Count > 0 Then
                             ' The neighbour of the removed row is made current and selected so
                             ' DisplayGridMessage shows it and the checks below see a selection.
-                            If Math.Min(iRow, dgMessages.Rows.Count - 1) >= 0 Then
-                                dgMessages.CurrentCell = dgMessages(0, Math.Min(iRow, dgMessages.Rows.Count - 1))
-                                dgMessages.Rows(dgMessages.CurrentRow.Index).Selected = True
-                            End If
+                            dgMessages.CurrentCell = dgMessages(0, Math.Min(iRow, dgMessages.Rows.Count - 1))
+                            dgMessages.Rows(dgMessages.CurrentRow.Index).Selected = True
                         End If
                         lvAttachment.Items.Clear()
                         DisplayGridMessage(False, "")

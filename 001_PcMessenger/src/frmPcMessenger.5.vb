@@ -246,17 +246,15 @@ Private Sub rtfGrdMsg_KeyPress(ByVal sender As Object, ByVal e As System.Windows
     Private Sub FormatContextMenu_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles FormatContextMenu.ItemClicked
         Dim sSelectedMnuItem As String
         sSelectedMnuItem = UCase(e.ClickedItem.Text)
+        FormatContextMenu.Hide()
 
         Select Case sSelectedMnuItem
 
             Case "COPY"
-                FormatContextMenu.Hide()
                 If rtfGrdMsg.SelectedText.Length > 0 Then rtfGrdMsg.Copy()
             Case "SELECT ALL"
-                FormatContextMenu.Hide()
                 rtfGrdMsg.SelectAll()
             Case "SAVE AS..."
-                FormatContextMenu.Hide()
                 Dim vDlg As SaveFileDialog = New SaveFileDialog
                 vDlg.Title = "Save As"
                 vDlg.OverwritePrompt = True
@@ -266,7 +264,6 @@ Private Sub rtfGrdMsg_KeyPress(ByVal sender As Object, ByVal e As System.Windows
                 End If
                 vDlg.Dispose()
             Case "PRINT..."
-                FormatContextMenu.Hide()
                 ' The print button's handler acts when the button becomes checked.
                 tsBtnPrint.Checked = True
 
