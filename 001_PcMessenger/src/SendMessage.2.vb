@@ -239,17 +239,7 @@ Partial Public Class SendMessage
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Try
             If IsNothing(dgDraft.CurrentRow) Then Exit Sub
-            ' The same count as frmPcMessenger.btnOK_Click: the n-th "D" row of the table.
-            Udp._DraftmsgID = -1
-            For iRowCount As Integer = 0 To Udp.dsMessage.Tables(0).Rows.Count - 1
-                If Udp.dsMessage.Tables(0).Rows(iRowCount)("MType").ToString = "D" Then
-                    Udp._DraftmsgID = Udp._DraftmsgID + 1
-                    If Udp._DraftmsgID = dgDraft.CurrentRow.Index Then
-                        Udp._DraftmsgID = iRowCount
-                        Exit For
-                    End If
-                End If
-            Next
+            Udp._DraftmsgID = Udp.GetDraftRow(dgDraft.CurrentRow.Index)
             Dim sFile As String = XMLWriter._StartupPath & dgDraft.CurrentRow.Cells("RMSG").Value
             If System.IO.File.Exists(sFile) Then
                 txtMessages.LoadFile(sFile)

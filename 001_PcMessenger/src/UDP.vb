@@ -45,6 +45,19 @@ Module Udp
 
     Private _sConversation As String
 
+    ''' <summary>
+    ''' The row in the message table of draft number iDraft, counting the "D" rows from zero, or -1.
+    ''' </summary>
+    Public Function GetDraftRow(ByVal iDraft As Integer) As Integer
+        For iRow As Integer = 0 To dsMessage.Tables(0).Rows.Count - 1
+            If dsMessage.Tables(0).Rows(iRow)("MType").ToString = "D" Then
+                If iDraft = 0 Then Return iRow
+                iDraft -= 1
+            End If
+        Next
+        Return -1
+    End Function
+
     Public Function IsUserConnect(ByVal _sRemoteMachine As String) As Boolean
         Dim sender As Socket = Nothing
         Dim RemoteEndPoint As IPEndPoint

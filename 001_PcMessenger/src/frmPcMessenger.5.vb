@@ -504,7 +504,6 @@ Private Sub rtfGrdMsg_KeyPress(ByVal sender As Object, ByVal e As System.Windows
 
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        Dim iRowCount As Integer
         Dim _frm As Form
         Try
             If lvConnected.Items.Count > 0 Then
@@ -517,16 +516,7 @@ Private Sub rtfGrdMsg_KeyPress(ByVal sender As Object, ByVal e As System.Windows
                 Next
 
                 ' keep a row no of draft message (dgDraft.CurrentRow.Index) start from zero 
-                Udp._DraftmsgID = -1
-                For iRowCount = 0 To Udp.dsMessage.Tables(0).Rows.Count
-                    If Udp.dsMessage.Tables(0).Rows(iRowCount)("MType").ToString = "D" Then
-                        Udp._DraftmsgID = Udp._DraftmsgID + 1
-                        If Udp._DraftmsgID = dgDraft.CurrentRow.Index Then
-                            Udp._DraftmsgID = iRowCount
-                            Exit For
-                        End If
-                    End If
-                Next
+                Udp._DraftmsgID = Udp.GetDraftRow(dgDraft.CurrentRow.Index)
                 Dim frmSendMsg As New SendMessage(dgDraft.CurrentRow.Index)
                 frmSendMsg.Show()
                 If Me.Location.X > 0 And Me.Location.Y > 0 Then
