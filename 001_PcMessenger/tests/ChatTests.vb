@@ -21,14 +21,6 @@ Public Class ChatTests
         Return CStr(f.Invoke(New Func(Of String)(Function() Messenger.Control(f, "txtConversation").Text)))
     End Function
 
-    Private Shared Function Wait(ByVal f As Func(Of Boolean)) As Boolean
-        For i As Integer = 1 To 75
-            If f() Then Return True
-            Threading.Thread.Sleep(200)
-        Next
-        Return False
-    End Function
-
     Private Sub CloseForm(ByVal f As Form)
         f.Invoke(New MethodInvoker(AddressOf f.Close))
     End Sub
@@ -44,7 +36,7 @@ Public Class ChatTests
                    Return Messenger.CallPrivate(m.Main, "lvConnected_DoubleClick", Nothing, EventArgs.Empty)
                End Function)
         Udp.bLog = False
-        Assert.True(Wait(Function() Open(Of Chat)("carol\10.77.9.7").Count = 1))
+        Assert.True(Messenger.Poll(Function() Open(Of Chat)("carol\10.77.9.7").Count = 1))
         CloseForm(Open(Of Chat)("carol\10.77.9.7")(0))
         Assert.True(m.WaitFor(Function() m.Main.lstConnected.FindStringExact("carol\10.77.9.7") = -1))
         Messenger.SendUdp("LO", "10.77.9.7", "carol")
@@ -54,16 +46,16 @@ Public Class ChatTests
     Public Sub AMessageOpensAChatTheReplyIdJoinsItAndAfterClosingANewOneOpens()
         Dim key As String = "dave\10.77.9.6"
         Messenger.SendUdp("OM", "10.77.9.6", "dave", Rtf("first"), "dave10.77.9.6|" & Udp._LocalUser & Udp._sLocalHost)
-        Assert.True(Wait(Function() Open(Of Chat)(key).Count = 1 AndAlso Conversation(Open(Of Chat)(key)(0)).Contains("dave : first")))
+        Assert.True(Messenger.Poll(Function() Open(Of Chat)(key).Count = 1 AndAlso Conversation(Open(Of Chat)(key)(0)).Contains("dave : first")))
         ' The id of what this side sent names the two users the other way round: the same window takes it.
         Messenger.SendUdp("OM", "10.77.9.6", "dave", Rtf("second"), Udp._LocalUser & Udp._sLocalHost & "|dave10.77.9.6")
         Dim chat As Form = Open(Of Chat)(key)(0)
-        Assert.True(Wait(Function() Conversation(chat).Contains("dave : second")))
+        Assert.True(Messenger.Poll(Function() Conversation(chat).Contains("dave : second")))
         Assert.Equal(1, Open(Of Chat)(key).Count)
         CloseForm(chat)
         Assert.True(m.WaitFor(Function() m.Main.lstConnected.FindStringExact(key) = -1))
         Messenger.SendUdp("OM", "10.77.9.6", "dave", Rtf("third"), "dave10.77.9.6|" & Udp._LocalUser & Udp._sLocalHost)
-        Assert.True(Wait(Function() Open(Of Chat)(key).Count = 1 AndAlso Conversation(Open(Of Chat)(key)(0)).Contains("dave : third")))
+        Assert.True(Messenger.Poll(Function() Open(Of Chat)(key).Count = 1 AndAlso Conversation(Open(Of Chat)(key)(0)).Contains("dave : third")))
         Assert.DoesNotContain("first", Conversation(Open(Of Chat)(key)(0)))
         CloseForm(Open(Of Chat)(key)(0))
     End Sub
@@ -72,10 +64,10 @@ Public Class ChatTests
     Public Sub MessagesOfAnotherIdOrMissingFieldsStayOutOfAChat()
         Dim key As String = "erin\10.77.9.5"
         Messenger.SendUdp("OM", "10.77.9.5", "erin", Rtf("mine"), "erin10.77.9.5|" & Udp._LocalUser & Udp._sLocalHost)
-        Assert.True(Wait(Function() Open(Of Chat)(key).Count = 1 AndAlso Conversation(Open(Of Chat)(key)(0)).Contains("erin : mine")))
+        Assert.True(Messenger.Poll(Function() Open(Of Chat)(key).Count = 1 AndAlso Conversation(Open(Of Chat)(key)(0)).Contains("erin : mine")))
         Messenger.SendUdp("OM", "10.77.9.5", "erin", Rtf("short"))
         Messenger.SendUdp("OM", "10.77.9.4", "fred", Rtf("other"), "fred10.77.9.4|" & Udp._LocalUser & Udp._sLocalHost)
-        Assert.True(Wait(Function() Open(Of Chat)("fred\10.77.9.4").Count = 1))
+        Assert.True(Messenger.Poll(Function() Open(Of Chat)("fred\10.77.9.4").Count = 1))
         Dim text As String = Conversation(Open(Of Chat)(key)(0))
         Assert.DoesNotContain("short", text)
         Assert.DoesNotContain("other", text)
@@ -87,7 +79,7 @@ Public Class ChatTests
     Public Sub AFileWithTrueOpensAChatThatSaysSoAndWithFalseDoesNot()
         Messenger.SendUdp("SF", "10.77.9.3", "gina", "a.txt|5", "gina10.77.9.3|" & Udp._LocalUser & Udp._sLocalHost, "True")
         Messenger.SendUdp("SF", "10.77.9.2", "hank", "b.txt|5", "1512202609", "False")
-        Assert.True(Wait(Function() Open(Of Chat)("gina\10.77.9.3").Count = 1 AndAlso Conversation(Open(Of Chat)("gina\10.77.9.3")(0)).Contains("a.txt, file copied successfully.")))
+        Assert.True(Messenger.Poll(Function() Open(Of Chat)("gina\10.77.9.3").Count = 1 AndAlso Conversation(Open(Of Chat)("gina\10.77.9.3")(0)).Contains("a.txt, file copied successfully.")))
         Assert.Empty(Open(Of Chat)("hank\10.77.9.2"))
         CloseForm(Open(Of Chat)("gina\10.77.9.3")(0))
     End Sub
@@ -109,7 +101,7 @@ Public Class ChatTests
         Messenger.SendUdp("AC", Udp._LocalMachine, Udp._LocalUser, "ACF", id)
         Messenger.SendUdp("CM", "10.77.9.5", "erin", Rtf("hi all"), id)
         Messenger.SendUdp("CM", "10.77.9.5", "erin", Rtf("elsewhere"), "15122026090002")
-        Assert.True(Wait(Function() Conversation(conf).Contains("erin : hi all")))
+        Assert.True(Messenger.Poll(Function() Conversation(conf).Contains("erin : hi all")))
         Dim text As String = Conversation(conf)
         Assert.Contains("erin has joined the conference.", text)
         Assert.Contains("fred has decliend to join.", text)
@@ -117,7 +109,7 @@ Public Class ChatTests
         Assert.DoesNotContain("elsewhere", text)
         Assert.Equal({"10.77.9.5"}, m.OnUI(Function() users.Items.Cast(Of ListViewItem)().Select(Function(i) i.Name).ToArray()))
         Messenger.SendUdp("OC", "10.77.9.5", "erin", id)
-        Assert.True(Wait(Function() Conversation(conf).Contains("erin has left the conference.")))
+        Assert.True(Messenger.Poll(Function() Conversation(conf).Contains("erin has left the conference.")))
         Assert.Equal(0, m.OnUI(Function() users.Items.Count))
         CloseForm(conf)
     End Sub
@@ -126,10 +118,10 @@ Public Class ChatTests
     Public Sub AnInvitationOpensAConferenceThatDecliningCloses()
         ' The inviter is this host itself, so that the answer reaches a listening host.
         Messenger.SendUdp("CF", Udp._LocalMachine, "ivan", "Join My Conference..", "15122026090003")
-        Assert.True(Wait(Function() Open(Of Conference)().Count = 1 AndAlso Open(Of Conference)()(0).Controls.Find("lblMessage", True).Length = 1))
+        Assert.True(Messenger.Poll(Function() Open(Of Conference)().Count = 1 AndAlso Open(Of Conference)()(0).Controls.Find("lblMessage", True).Length = 1))
         Dim conf As Form = Open(Of Conference)()(0)
         Assert.Equal("ivan has sent conference invitation. Do you want to accept the invitation ?", CStr(conf.Invoke(New Func(Of String)(Function() Messenger.Control(conf, "lblMessage").Text))))
         conf.Invoke(New MethodInvoker(Sub() Messenger.CallPrivate(conf, "lnkCancelFile_LinkClicked", Nothing, Nothing)))
-        Assert.True(Wait(Function() Open(Of Conference)().Count = 0))
+        Assert.True(Messenger.Poll(Function() Open(Of Conference)().Count = 0))
     End Sub
 End Class

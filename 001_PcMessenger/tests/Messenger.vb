@@ -52,11 +52,23 @@ Public Class Messenger
 
     ''' <summary>Waits up to 15 s for a condition read on the main window's thread.</summary>
     Public Function WaitFor(ByVal f As Func(Of Boolean)) As Boolean
+        Return Poll(Function() OnUI(f))
+    End Function
+
+    ''' <summary>Waits up to 15 s for a condition read on the calling thread.</summary>
+    Public Shared Function Poll(ByVal f As Func(Of Boolean)) As Boolean
         For i As Integer = 1 To 75
-            If OnUI(f) Then Return True
+            If f() Then Return True
             Thread.Sleep(200)
         Next
         Return False
+    End Function
+
+    ''' <summary>The text of a message box form, or "" for any other form.</summary>
+    Public Shared Function BoxText(ByVal f As Form) As String
+        Dim fi As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        If fi Is Nothing Then Return ""
+        Return CStr(fi.GetValue(f))
     End Function
 
     ''' <summary>Sends a datagram in the program's own format to its UDP port, as another host does.</summary>

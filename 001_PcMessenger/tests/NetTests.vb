@@ -24,7 +24,7 @@ Public Class NetTests
                    Dim answer As New Windows.Forms.Timer With {.Interval = 200}
                    AddHandler answer.Tick, Sub()
                                                For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
-                                                   If BoxText(f).Contains("icons") Then ClickBox(f, "OK")
+                                                   If Messenger.BoxText(f).Contains("icons") Then ClickBox(f, "OK")
                                                Next
                                            End Sub
                    answer.Start()
@@ -36,17 +36,11 @@ Public Class NetTests
     Public Sub Dispose() Implements IDisposable.Dispose
         m.OnUI(Function()
                    For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
-                       If BoxText(f).Length > 0 AndAlso Not ClickBox(f, "OK") Then ClickBox(f, "No")
+                       If Messenger.BoxText(f).Length > 0 AndAlso Not ClickBox(f, "OK") Then ClickBox(f, "No")
                    Next
                    Return True
                End Function)
     End Sub
-
-    Private Shared Function BoxText(ByVal f As Form) As String
-        Dim fi As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        If fi Is Nothing Then Return ""
-        Return CStr(fi.GetValue(f))
-    End Function
 
     Private Shared Function ClickBox(ByVal f As Form, ByVal sButton As String) As Boolean
         For Each c As Control In f.Controls
@@ -101,7 +95,7 @@ Public Class NetTests
     Private Sub Answer(ByVal sButton As String)
         Assert.True(m.WaitFor(Function()
                                   For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
-                                      If BoxText(f).Contains("Delete") AndAlso ClickBox(f, sButton) Then Return True
+                                      If Messenger.BoxText(f).Contains("Delete") AndAlso ClickBox(f, sButton) Then Return True
                                   Next
                                   Return False
                               End Function), "no message box to answer " & sButton)

@@ -1,6 +1,5 @@
 ' M3 Send (group, several), M8 Drafts, M9 Spelling and M10 Presets, through Send Message opened
 ' on the running main window's thread, as New opens it; the recipient is the tester itself.
-Imports System.Reflection
 
 <Collection("Messenger")>
 Public Class SendTests
@@ -26,7 +25,7 @@ Public Class SendTests
     Private Shared Sub CloseMessageBoxes()
         For Each o As Form In Application.OpenForms
             If o.GetType.Name = "MessageBoxForm" Then
-                boxes.Add(CStr(o.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)))
+                boxes.Add(Messenger.BoxText(o))
                 o.Close()
                 Exit For
             End If
