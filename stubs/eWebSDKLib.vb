@@ -24,9 +24,6 @@ Namespace eWebSDKLib
     <System.Runtime.InteropServices.ComVisible(True), System.Runtime.InteropServices.ProgId("eWebSDK")>
     Public Class eWebSDK
 
-        Public Sub New()
-        End Sub
-
         ''' <summary>
         ''' No purchase can be made: answers unpaid, and the result data gets no order.
         ''' </summary>
@@ -58,10 +55,6 @@ Namespace eWebSDKLib
     <System.Runtime.InteropServices.ComVisible(True)>
     Public Class eWebSDKClass
         Inherits eWebSDK
-
-        Public Sub New()
-        End Sub
-
     End Class
 
     ''' <summary>
@@ -70,9 +63,6 @@ Namespace eWebSDKLib
     ''' </summary>
     <System.Runtime.InteropServices.ComVisible(True), System.Runtime.InteropServices.ProgId("eWebResultData")>
     Public Class eWebResultData
-
-        Public Sub New()
-        End Sub
 
         Public Function eWeb_GetOrderItemsByIndex(ByVal index As Integer, ByRef a As String, ByRef b As String, ByRef c As String, ByRef d As String, ByRef serialNumber As String, ByRef e As String, ByRef f As String, ByRef g As String, ByRef h As String) As eWeb_ReturnValues
             Return eWeb_ReturnValues.E_ACTIVATESN_INVALID_ORDER
