@@ -6,7 +6,7 @@ Imports PcMessenger.UploadFile
 Public Class Conference
     Private _LocUniqueId As String
     Private _sOutgoingMessage, _sPath As String, _sFilename As String = "", _sFileSize As String = ""
-    Private _sMessage, _sSendMachine, _sSendUser As String
+    Private _sMessage, _sNote, _sSendMachine, _sSendUser As String
     Private _sReceiveMachine, _sReceiveUser As String
     Private _bNewConference As Boolean
     Private pnlFile As Panel
@@ -16,12 +16,13 @@ Public Class Conference
     Private _sTempUId As String
     Private ilp As ImageListPopup
 
-    Public Sub New(ByVal RemoteHost As String, ByVal RemoteUser As String, ByVal UniqueId As String)
+    Public Sub New(ByVal RemoteHost As String, ByVal RemoteUser As String, ByVal Message As String, ByVal UniqueId As String)
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
+        _sNote = Message
         _sTempUId = UniqueId
         _sSendUser = RemoteUser
         _sSendMachine = RemoteHost
@@ -416,7 +417,9 @@ Public Class Conference
             pnlFile.Anchor = AnchorStyles.Left Or AnchorStyles.Right
 
             If _bNewConference = True Then
-                pnlFile.Controls.AddRange(New Control() {lblMessage, lnkAccept, lnkCancel})
+                ' The inviter's note, if any, stands beside the links.
+                ctrlLabel = New Label With {.Text = _sNote, .Name = "lblNote", .Location = New Point(100, 22), .Size = New Size(x - 100, 20), .Font = MessageFont}
+                pnlFile.Controls.AddRange(New Control() {lblMessage, lnkAccept, lnkCancel, ctrlLabel})
             Else
                 ctrlLabel = New Label
                 ctrlLabel.Text = "[" & _sFilename & "] [" & Math.Ceiling(Val(_sFileSize) / 1024) & " KB]"

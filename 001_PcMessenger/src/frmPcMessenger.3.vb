@@ -269,8 +269,7 @@ Partial Public Class frmPcMessenger
 
     Private Sub OpenConferenceWindow(ByVal data As Object)
         Try
-            ' data(2), the message, is not passed to Conference.
-            Application.Run(New Conference(data(0), data(1), data(3)))
+            Application.Run(New Conference(data(0), data(1), data(2), data(3)))
         Catch ex As Exception
             Throw ex
         End Try

@@ -124,4 +124,14 @@ Public Class ChatTests
         conf.Invoke(New MethodInvoker(Sub() Messenger.CallPrivate(conf, "lnkCancelFile_LinkClicked", Nothing, Nothing)))
         Assert.True(Messenger.Poll(Function() Open(Of Conference)().Count = 0))
     End Sub
+
+    <Fact>
+    Public Sub AnInvitationShowsTheNoteTheInviterWrote()
+        Messenger.SendUdp("CF", Udp._LocalMachine, "ivan", "Budget at 3, bring the figures", "15122026090004")
+        Assert.True(Messenger.Poll(Function() Open(Of Conference)().Count = 1 AndAlso Open(Of Conference)()(0).Controls.Find("lblNote", True).Length = 1))
+        Dim conf As Form = Open(Of Conference)()(0)
+        Assert.Equal("Budget at 3, bring the figures", CStr(conf.Invoke(New Func(Of String)(Function() Messenger.Control(conf, "lblNote").Text))))
+        CloseForm(conf)
+        Assert.True(Messenger.Poll(Function() Open(Of Conference)().Count = 0))
+    End Sub
 End Class
