@@ -245,7 +245,7 @@ Partial Public Class frmPcMessenger
         End Try
     End Sub
 
-    Private Sub JoinConference(ByVal RemoteHost As String, ByVal RemoteUser As String, ByVal Message As String, ByVal UniqueId As String)
+    Friend Sub JoinConference(ByVal RemoteHost As String, ByVal RemoteUser As String, ByVal Message As String, ByVal UniqueId As String)
 
         Try
 
@@ -269,7 +269,8 @@ Partial Public Class frmPcMessenger
 
     Private Sub OpenConferenceWindow(ByVal data As Object)
         Try
-            Application.Run(New Conference(data(0), data(1), data(2), data(3)))
+            ' Invite starts this host's own new conference here without an inviter, data(0).
+            Application.Run(If(IsNothing(data(0)), New Conference(data(3)), New Conference(data(0), data(1), data(2), data(3))))
         Catch ex As Exception
             Throw ex
         End Try

@@ -17,8 +17,11 @@ Public Class ChatTests
         Return m.OnUI(Function() Application.OpenForms.Cast(Of Form)().Where(Function(f) TypeOf f Is T AndAlso (tag Is Nothing OrElse CStr(f.Tag) = tag)).ToList())
     End Function
 
+    ' A window whose thread has no message loop left fails the test rather than holds it up.
     Private Shared Function Conversation(ByVal f As Form) As String
-        Return CStr(f.Invoke(New Func(Of String)(Function() Messenger.Control(f, "txtConversation").Text)))
+        Dim r As IAsyncResult = f.BeginInvoke(New Func(Of String)(Function() Messenger.Control(f, "txtConversation").Text))
+        If Not r.AsyncWaitHandle.WaitOne(30000) Then Throw New TimeoutException("the window's thread runs no message loop")
+        Return CStr(f.EndInvoke(r))
     End Function
 
     Private Sub CloseForm(ByVal f As Form)
@@ -133,5 +136,27 @@ Public Class ChatTests
         Assert.Equal("Budget at 3, bring the figures", CStr(conf.Invoke(New Func(Of String)(Function() Messenger.Control(conf, "lblNote").Text))))
         CloseForm(conf)
         Assert.True(Messenger.Poll(Function() Open(Of Conference)().Count = 0))
+    End Sub
+
+    <Fact>
+    Public Sub AConferenceStartedFromAChatStillShowsMessagesAfterTheChatCloses()
+        ' The chat's user is on this host itself, so that the invitation reaches a listening host.
+        Dim key As String = "ivan\" & Udp._LocalMachine
+        Messenger.SendUdp("OM", Udp._LocalMachine, "ivan", Rtf("shall we?"), "ivan" & Udp._LocalMachine & "|" & Udp._LocalUser & Udp._sLocalHost)
+        Assert.True(Messenger.Poll(Function() Open(Of Chat)(key).Count = 1))
+        Dim chat As Form = Open(Of Chat)(key)(0)
+        chat.Invoke(New MethodInvoker(Sub() Messenger.CallPrivate(chat, "tsbtnConference_Click", Nothing, EventArgs.Empty)))
+        Dim invite As Form = Open(Of Invite)()(0)
+        invite.Invoke(New MethodInvoker(Sub() Messenger.Click(invite, "btnInvite")))
+        ' This host's own invitation is closed unanswered; the conference it started stays.
+        Dim invited As Func(Of Form, Boolean) = Function(f) f.Controls.Find("lblMessage", True).Length = 1
+        Assert.True(Messenger.Poll(Function() Open(Of Conference)().Count = 2 AndAlso Open(Of Conference)().Any(invited)))
+        CloseForm(Open(Of Conference)().First(invited))
+        CloseForm(chat)
+        Dim conf As Form = Open(Of Conference)()(0)
+        Dim id As String = CStr(GetType(Conference).GetField("_LocUniqueId", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(conf))
+        Messenger.SendUdp("CM", "10.77.9.5", "erin", Rtf("still here"), id)
+        Assert.True(Messenger.Poll(Function() Conversation(conf).Contains("erin : still here")))
+        CloseForm(conf)
     End Sub
 End Class
