@@ -17,8 +17,8 @@ Public Class frmSearch
                 Dim OpenForm As frmPrint = CType(Application.OpenForms.Item("frmPrint"), frmPrint)
                 If IsNothing(OpenForm) Then
                     OpenForm = New frmPrint(CStr(Msg.Value))
-                    OpenForm.Show(Me)
-                    OpenForm.Activate()
+                    ' Modal, as Find is: under Mono a modeless window cannot close while Find is active.
+                    OpenForm.ShowDialog(Me)
                 Else
                     OpenForm.Activate()
                 End If
@@ -181,8 +181,8 @@ Public Class frmSearch
             Dim OpenForm As frmPrint = CType(Application.OpenForms.Item("frmPrint"), frmPrint)
             If IsNothing(OpenForm) Then
                 OpenForm = New frmPrint(CStr(Msg.Value))
-                OpenForm.Show(Me)
-                OpenForm.Activate()
+                ' Modal, as Find is: under Mono a modeless window cannot close while Find is active.
+                OpenForm.ShowDialog(Me)
             Else
                 OpenForm.Activate()
             End If

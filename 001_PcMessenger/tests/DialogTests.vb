@@ -140,18 +140,23 @@ Public Class DialogTests
                    XMLWriter.WriteMessage("printer", "10.77.9.6", "", "print me please", sRtf, "", False, "R")
                    Return True
                End Function)
-        Dim sFind, sAltP, sBar As String
+        Dim sBar As String
+        Dim texts As New List(Of String)
+        ' Find opens Print Message modally: a step reads it and closes it, and Find goes on.
+        Dim readAndClose As Func(Of Boolean) = Function()
+                                                   Dim p As frmPrint = CType(Open("frmPrint"), frmPrint)
+                                                   If p Is Nothing Then Return False
+                                                   texts.Add(p.rtfMessage.Text.Trim)
+                                                   p.btnClose.PerformClick()
+                                                   Return True
+                                               End Function
         NoBox(Drive(Sub()
                                Dim f As New frmSearch
                                f.Show(m.Main)
                                f.txtFrom.Text = "printer"
                                f.btnSearch.PerformClick()
                                Messenger.CallPrivate(f, "dgMessages_CellDoubleClick", f.dgMessages, New DataGridViewCellEventArgs(3, 0))
-                               sFind = CType(Open("frmPrint"), frmPrint).rtfMessage.Text
-                               Open("frmPrint").Close()
                                Messenger.CallPrivate(f, "frmSearch_KeyDown", f, New KeyEventArgs(Keys.Alt Or Keys.P))
-                               sAltP = CType(Open("frmPrint"), frmPrint).rtfMessage.Text
-                               Open("frmPrint").Close()
                                f.Close()
                                For Each r As DataGridViewRow In m.Main.dgMessages.Rows
                                    If CStr(r.Cells("User").Value) = "printer" Then m.Main.dgMessages.CurrentCell = r.Cells("User")
@@ -159,10 +164,45 @@ Public Class DialogTests
                                m.Main.tsBtnPrint.Checked = True
                                sBar = CType(Open("frmPrint"), frmPrint).rtfMessage.Text
                                Open("frmPrint").Close()
-                           End Sub))
-        Assert.Equal("print me please", sFind.Trim)
-        Assert.Equal("print me please", sAltP.Trim)
+                           End Sub, readAndClose, readAndClose))
+        Assert.Equal(New String() {"print me please", "print me please"}, texts)
         Assert.Equal("print me please", sBar.Trim)
+    End Sub
+
+    <Fact>
+    Public Sub PrintMessageFromFindClosesWhileFindIsTheActiveWindow()
+        Dim sRtf As String = XMLWriter.SaveMessageRTF("{\rtf1 close me please}", True)
+        m.OnUI(Function()
+                   XMLWriter.WriteMessage("closer", "10.77.9.3", "", "close me please", sRtf, "", False, "R")
+                   Return True
+               End Function)
+        Dim f As frmSearch = Nothing
+        Dim bClosed As Boolean
+        ' Find opens modal from the toolbar. The double-click is posted, so that a modal Print
+        ' Message does not hold up the steps' timer. Then Find gets the keyboard focus, as after
+        ' Print... or a copy (with no window manager, Mono's active form is the focused window).
+        NoBox(Drive(Sub() m.Main.tsBtnFind.Checked = True,
+                           Function()
+                               f = CType(Open("frmSearch"), frmSearch)
+                               If f Is Nothing Then Return False
+                               f.txtFrom.Text = "closer"
+                               f.btnSearch.PerformClick()
+                               f.BeginInvoke(Sub() Messenger.CallPrivate(f, "dgMessages_CellDoubleClick", f.dgMessages, New DataGridViewCellEventArgs(3, 0)))
+                               Return True
+                           End Function,
+                           Function()
+                               Dim p As frmPrint = CType(Open("frmPrint"), frmPrint)
+                               If p Is Nothing Then Return False
+                               Process.Start("xdotool", "windowfocus --sync " & f.Handle.ToString).WaitForExit()
+                               p.btnClose.PerformClick()
+                               Return True
+                           End Function,
+                           Function()
+                               bClosed = Open("frmPrint") Is Nothing
+                               f.btnClose.PerformClick()
+                               Return True
+                           End Function))
+        Assert.True(bClosed, "Print Message stayed open")
     End Sub
 
     ''' <summary>Settings.xml as it is, or Nothing when there is none.</summary>
