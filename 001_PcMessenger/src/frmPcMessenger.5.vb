@@ -391,17 +391,22 @@ Private Sub rtfGrdMsg_KeyPress(ByVal sender As Object, ByVal e As System.Windows
                 Dim filename As String = Trim(lvAttachment.SelectedItems(0).Name)
                 Dim sPath As String = XMLWriter._StartupPath & "\Receive\" & filename
                 If File.Exists(sPath) Then
-                    Try
-                        Diagnostics.Process.Start(String.Concat("", sPath, ""))
-                    Catch exp As Exception
-                        ' Mono starts no program for a data file (Access denied); xdg-open opens it.
-                        Process.Start("xdg-open", """" & sPath.Replace("\", "/") & """")
-                    End Try
-
-
+                    OpenAttachment(sPath)
                 End If
             End If
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Opens a received file in its program; Find opens a message's attachment through it too.
+    ''' </summary>
+    Friend Shared Sub OpenAttachment(ByVal sPath As String)
+        Try
+            Diagnostics.Process.Start(String.Concat("", sPath, ""))
+        Catch exp As Exception
+            ' Mono starts no program for a data file (Access denied); xdg-open opens it.
+            Process.Start("xdg-open", """" & sPath.Replace("\", "/") & """")
+        End Try
     End Sub
     Private Sub lvAttachment_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lvAttachment.MouseDoubleClick
         OpenAttachment()

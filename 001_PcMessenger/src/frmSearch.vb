@@ -167,13 +167,8 @@ Public Class frmSearch
             If e.ColumnIndex = 0 Then
                 Msg = dgMessages.Item(e.ColumnIndex, e.RowIndex)
                 If IO.File.Exists(XMLWriter._StartupPath & "\Receive\" & Msg.Tag) Then
-                    Try
-                        Process.Start(XMLWriter._StartupPath & "\Receive\" & Msg.Tag & "")
-                        Exit Sub
-                    Catch ex As Exception
-                        Process.Start("explorer.exe", XMLWriter._StartupPath & "\Receive")
-                        Exit Sub
-                    End Try
+                    frmPcMessenger.OpenAttachment(XMLWriter._StartupPath & "\Receive\" & Msg.Tag)
+                    Exit Sub
                 End If
             End If
             Msg = dgMessages.Item("RMSG", e.RowIndex)
@@ -224,7 +219,7 @@ Public Class frmSearch
                 End If
                 Dim Msg As DataGridViewCell = dgMessages.Item(e.ColumnIndex, e.RowIndex)
                 Msg.ToolTipText = disp
-                Msg.Tag = disp
+                Msg.Tag = Split(disp, "|")(0)
             End If
         Catch ex As System.IndexOutOfRangeException
             'do nothing

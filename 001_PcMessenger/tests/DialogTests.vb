@@ -205,6 +205,54 @@ Public Class DialogTests
         Assert.True(bClosed, "Print Message stayed open")
     End Sub
 
+    <Fact>
+    Public Sub FindDoubleClickOnTheAttachmentColumnOpensTheFirstReceivedFile()
+        ' A stand-in xdg-open, first on PATH, writes down the file it is asked to open.
+        Dim sBin As String = Path.Combine(Path.GetTempPath(), "find-open")
+        Dim sOpened As String = Path.Combine(sBin, "opened")
+        Directory.CreateDirectory(sBin)
+        File.WriteAllText(Path.Combine(sBin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > " & sOpened & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(sBin, "xdg-open")).WaitForExit()
+        File.Delete(sOpened)
+        Directory.CreateDirectory(XMLWriter._StartupPath & "/Receive")
+        File.WriteAllText(XMLWriter._StartupPath & "/Receive/finds_1.txt", "found")
+        m.OnUI(Function()
+                   XMLWriter.WriteMessage("attacher", "10.77.9.2", "", "two files", "", "finds_1.txt|finds_2.txt|", False, "R")
+                   Return True
+               End Function)
+        Dim sPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", sBin & ":" & sPath)
+        Try
+            Dim f As frmSearch = Nothing
+            Dim bPrint As Boolean
+            NoBox(Drive(Sub()
+                                   f = New frmSearch
+                                   f.Show(m.Main)
+                                   f.txtFrom.Text = "attacher"
+                                   f.btnSearch.PerformClick()
+                               End Sub,
+                               Function()
+                                   ' The attachment cell holds its file once the grid has drawn it. The
+                                   ' double-click is posted, as a modal Print Message would hold up the steps.
+                                   If f.dgMessages.Item(0, 0).Tag Is Nothing Then Return False
+                                   f.BeginInvoke(Sub() Messenger.CallPrivate(f, "dgMessages_CellDoubleClick", f.dgMessages, New DataGridViewCellEventArgs(0, 0)))
+                                   Return True
+                               End Function,
+                               Function()
+                                   Dim p As frmPrint = CType(Open("frmPrint"), frmPrint)
+                                   bPrint = p IsNot Nothing
+                                   If bPrint Then p.btnClose.PerformClick()
+                                   f.Close()
+                                   Return True
+                               End Function))
+            Assert.False(bPrint, "Print Message opened instead")
+            Assert.True(Messenger.Poll(Function() File.Exists(sOpened)), "nothing was opened")
+            Assert.EndsWith("/Receive/finds_1.txt", File.ReadAllText(sOpened).Trim)
+        Finally
+            Environment.SetEnvironmentVariable("PATH", sPath)
+        End Try
+    End Sub
+
     ''' <summary>Settings.xml as it is, or Nothing when there is none.</summary>
     Private Shared Function Backup() As String
         Return If(File.Exists(XMLWriter.MUSER), File.ReadAllText(XMLWriter.MUSER), Nothing)
