@@ -149,11 +149,12 @@ Partial Public Class frmPcMessenger
                 m_normalWidth = Me.Width
                 m_normalHeight = Me.Height
 
-                ' Auto-start with start-minimized keeps the form hidden and off the taskbar, and
-                ' skips restoring the saved layout.
+                ' Auto-start with start-minimized leaves only the tray icon, and skips restoring the
+                ' saved layout. The form hides once it is shown, since a hide in Load does not last,
+                ' and hidden it is off the taskbar; ShowInTaskbar is left alone, since under Mono its
+                ' change recreates the handle and raises Load again.
                 If Udp.bAutoStart = True And Udp.bStartMin = True Then
-                    Me.Hide()
-                    Me.ShowInTaskbar = False
+                    AddHandler Shown, Sub() Hide()
                 Else
 
 
