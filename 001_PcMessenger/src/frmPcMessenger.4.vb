@@ -101,12 +101,14 @@ Partial Public Class frmPcMessenger
     End Sub
     ''' <summary>
     ''' A double click on the column 0 header cycles the folders R -&gt; S -&gt; D -&gt; R, changing
-    ''' the header text each time.
+    ''' the header text each time. It comes as MouseDoubleClick on a header, which both runtimes
+    ''' raise once; Mono never raises ColumnHeaderMouseDoubleClick.
     ''' </summary>
-    Private Sub dgMessages_ColumnHeaderMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dgMessages.ColumnHeaderMouseDoubleClick
+    Private Sub dgMessages_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgMessages.MouseDoubleClick
+        Dim hit As DataGridView.HitTestInfo = dgMessages.HitTest(e.X, e.Y)
         'Switch to sent messages
         'Mouse click on date, sort messages
-        If e.ColumnIndex = 0 And e.RowIndex = -1 Then
+        If hit.ColumnIndex = 0 And hit.Type = DataGridViewHitTestType.ColumnHeader Then
             Try
                 'Change column 0 header
                 If _sSentRec = "D" Then 'Set the header for received messages.
@@ -114,7 +116,7 @@ Partial Public Class frmPcMessenger
                     dgMessages.Columns("User").ToolTipText = "Switch to Folders ALT-W"
                     _sSentRec = "R"
                 ElseIf _sSentRec = "S" Then 'coming from sent
-                    dgMessages.Columns("User").HeaderText = "Drafts"
+                    dgMessages.Columns("User").HeaderText = "Draft(s)"
                     dgMessages.Columns("User").ToolTipText = "Switch to Folders ALT-W"
                     _sSentRec = "D"
                 ElseIf _sSentRec = "R" Then 'coming for received
@@ -130,7 +132,7 @@ Partial Public Class frmPcMessenger
         End If
         ' Runs for any header double click, so the first row is selected. DisplayGridMessage is
         ' still called when the grid is empty.
-        If e.RowIndex = -1 Then
+        If hit.Type = DataGridViewHitTestType.ColumnHeader Then
             If dgMessages.Rows.Count <> 0 Then dgMessages.CurrentCell = dgMessages(0, 0)
             DisplayGridMessage(False, "")
         End If

@@ -175,6 +175,28 @@ Public Class NetTests
         Assert.Equal(iDistance, m.OnUI(Function() m.Main.spltMain.SplitterDistance))
     End Sub
 
+    ' M5: a double-click on the first column's header shows the next folder's messages, once,
+    ' whether the runtime raises only MouseDoubleClick for it (Mono) or ColumnHeaderMouseDoubleClick
+    ' as well (.NET).
+    <Fact>
+    Public Sub HeaderDoubleClickShowsTheNextFolderOnce()
+        Receive("10.77.9.39", "nina", "header me")
+        ToReceived()
+        For Each sFolder As String In New String() {"S", "D"}
+            m.OnUI(Function()
+                       Dim g As DataGridView = m.Main.dgMessages
+                       Dim r As Drawing.Rectangle = g.GetCellDisplayRectangle(0, -1, True)
+                       Dim e As New MouseEventArgs(MouseButtons.Left, 2, r.X + r.Width \ 2, r.Y + r.Height \ 2, 0)
+                       Messenger.CallPrivate(g, "OnMouseDoubleClick", e)
+                       If sFolder = "D" Then Messenger.CallPrivate(g, "OnColumnHeaderMouseDoubleClick", New DataGridViewCellMouseEventArgs(0, -1, e.X, e.Y, e))
+                       Return True
+                   End Function)
+            Assert.Equal(If(sFolder = "S", "Sent To", "Draft(s)"), m.OnUI(Function() m.Main.dgMessages.Columns("User").HeaderText))
+            Dim types As String() = m.OnUI(Function() (From row As DataGridViewRow In m.Main.dgMessages.Rows Select CStr(row.Cells("MType").Value)).ToArray())
+            Assert.Equal(m.OnUI(Function() Enumerable.Repeat(sFolder, Udp.dsMessage.Tables(0).Select("MType='" & sFolder & "'").Length).ToArray()), types)
+        Next
+    End Sub
+
     ' M6: Quick reply sends the preset at once to the message's sender (here the own host).
     <Fact>
     Public Sub QuickReplyReachesTheSender()
