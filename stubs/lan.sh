@@ -5,7 +5,8 @@
 #                          it; with IP (e.g. 10.77.0.1) it joins the other hosts on a bridge in
 #                          the namespace "pclan", and every host's hosts file names them all.
 #   lan.sh run NAME CMD..  runs CMD on host NAME, whose host name is NAME and whose temporary
-#                          folder (TMPDIR) is its own, as on a machine of its own.
+#                          folder (TMPDIR) is its own, as on a machine of its own. A missing
+#                          host is added first, with loopback only.
 #   lan.sh del NAME..      removes the hosts, and the bridge with the last of them.
 set -e
 cmd=$1; shift
@@ -30,6 +31,7 @@ add)
     fi ;;
 run)
     n=$1; shift
+    ip netns list | grep -qw "$n" || "$0" add "$n"
     mkdir -p "/tmp/pclan-$n"; export TMPDIR="/tmp/pclan-$n"
     exec ip netns exec "$n" unshare --uts sh -c 'hostname "$0"; exec "$@"' "$n" "$@" ;;
 del)
