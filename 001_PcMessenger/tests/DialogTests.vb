@@ -135,11 +135,7 @@ Public Class DialogTests
 
     <Fact>
     Public Sub PrintOpensTheMessageFromFindAndTheToolbar()
-        Dim sRtf As String = XMLWriter.SaveMessageRTF("{\rtf1 print me please}", True)
-        m.OnUI(Function()
-                   XMLWriter.WriteMessage("printer", "10.77.9.6", "", "print me please", sRtf, "", False, "R")
-                   Return True
-               End Function)
+        StoreReceived("printer", "print me please")
         Dim sBar As String
         Dim texts As New List(Of String)
         ' Find opens Print Message modally: a step reads it and closes it, and Find goes on.
@@ -171,11 +167,7 @@ Public Class DialogTests
 
     <Fact>
     Public Sub PrintMessageFromFindClosesWhileFindIsTheActiveWindow()
-        Dim sRtf As String = XMLWriter.SaveMessageRTF("{\rtf1 close me please}", True)
-        m.OnUI(Function()
-                   XMLWriter.WriteMessage("closer", "10.77.9.3", "", "close me please", sRtf, "", False, "R")
-                   Return True
-               End Function)
+        StoreReceived("closer", "close me please")
         Dim f As frmSearch = Nothing
         Dim bClosed As Boolean
         ' Find opens modal from the toolbar. The double-click is posted, so that a modal Print
@@ -216,10 +208,7 @@ Public Class DialogTests
         File.Delete(sOpened)
         Directory.CreateDirectory(XMLWriter._StartupPath & "/Receive")
         File.WriteAllText(XMLWriter._StartupPath & "/Receive/finds_1.txt", "found")
-        m.OnUI(Function()
-                   XMLWriter.WriteMessage("attacher", "10.77.9.2", "", "two files", "", "finds_1.txt|finds_2.txt|", False, "R")
-                   Return True
-               End Function)
+        StoreReceived("attacher", "two files", "finds_1.txt|finds_2.txt|")
         Dim sPath As String = Environment.GetEnvironmentVariable("PATH")
         Environment.SetEnvironmentVariable("PATH", sBin & ":" & sPath)
         Try
@@ -251,6 +240,15 @@ Public Class DialogTests
         Finally
             Environment.SetEnvironmentVariable("PATH", sPath)
         End Try
+    End Sub
+
+    ''' <summary>Stores a received message with its RTF file, on the main window's thread, which writes the table.</summary>
+    Private Sub StoreReceived(ByVal sUser As String, ByVal sText As String, Optional ByVal sAttach As String = "")
+        Dim sRtf As String = XMLWriter.SaveMessageRTF("{\rtf1 " & sText & "}", True)
+        m.OnUI(Function()
+                   XMLWriter.WriteMessage(sUser, "10.77.9.6", "", sText, sRtf, sAttach, False, "R")
+                   Return True
+               End Function)
     End Sub
 
     ''' <summary>Settings.xml as it is, or Nothing when there is none.</summary>
