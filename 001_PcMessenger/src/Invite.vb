@@ -101,7 +101,8 @@ Public Class Invite
         _objConferecningForm = Application.OpenForms.Item("Conference")
 
         If IsNothing(_objConferecningForm) = True Or bNewWidnow = True Then
-            ' The conference runs on a thread of its own, as an accepted one does, so that it outlives a chat that opened this window.
+            ' The conference runs on a thread of its own, as an accepted one does, so that it
+            ' outlives a chat that opened this window.
             CType(Application.OpenForms("frmPcMessenger"), frmPcMessenger).JoinConference(Nothing, Nothing, Nothing, _LocUniqueId)
         End If
 
