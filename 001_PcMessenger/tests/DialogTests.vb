@@ -185,7 +185,7 @@ Public Class DialogTests
                            Function()
                                Dim p As frmPrint = CType(Open("frmPrint"), frmPrint)
                                If p Is Nothing Then Return False
-                               Process.Start("xdotool", "windowfocus --sync " & f.Handle.ToString).WaitForExit()
+                               Messenger.Xdo("windowfocus --sync " & f.Handle.ToString)
                                p.btnClose.PerformClick()
                                Return True
                            End Function,

@@ -79,6 +79,13 @@ Public Class Messenger
         End Using
     End Sub
 
+    ''' <summary>Runs xdotool on the tests' display (for at most 60 s) and returns the windows it lists.</summary>
+    Public Shared Function Xdo(ByVal sArgs As String) As String()
+        Using p As Process = Process.Start(New ProcessStartInfo("timeout", "60 xdotool " & sArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return p.StandardOutput.ReadToEnd().Split(New Char() {ChrW(10)}, StringSplitOptions.RemoveEmptyEntries)
+        End Using
+    End Function
+
     Public Shared Function Control(ByVal f As Form, ByVal name As String) As Control
         Return f.Controls.Find(name, True)(0)
     End Function

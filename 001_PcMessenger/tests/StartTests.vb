@@ -30,13 +30,6 @@ Public Class StartTests
     Private Shared Function setns(ByVal fd As Integer, ByVal nstype As Integer) As Integer
     End Function
 
-    ''' <summary>Runs xdotool on the tests' display (for at most 60 s) and returns the windows it lists.</summary>
-    Private Shared Function Xdo(ByVal sArgs As String) As String()
-        Using p As Process = Process.Start(New ProcessStartInfo("timeout", "60 xdotool " & sArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Return p.StandardOutput.ReadToEnd().Split(New Char() {ChrW(10)}, StringSplitOptions.RemoveEmptyEntries)
-        End Using
-    End Function
-
     ' M15/M1: with "Start PcMessenger minimized" saved, the built program started with an argument
     ' (an automatic start) on a host of its own, since the shared main window holds the ports here: a
     ' network namespace of this run, made as lan.sh makes a loopback host. Past the trial dialog and
@@ -50,14 +43,14 @@ Public Class StartTests
         Dim sSettings As String = sHome & "/.config/PcMessenger/PcMessenger/1.5/XML/Settings"
         Directory.CreateDirectory(sSettings)
         File.WriteAllText(sSettings & "/Settings.xml", "<Root><Configure><FCLOSE>0</FCLOSE><FEXIT>False</FEXIT><POPUP>False</POPUP><MSG>False</MSG><FLOG>False</FLOG><FSIZE>9</FSIZE><VUSER>True</VUSER><SMIN>True</SMIN><FNAME /><SFILE>False|</SFILE></Configure></Root>")
-        Dim before As String() = Xdo("search --name ''")
+        Dim before As String() = Messenger.Xdo("search --name ''")
         Dim psi As New ProcessStartInfo("unshare", "--net sh -c 'ip link set lo up; ip link set lo multicast on; ip route add 224.0.0.0/4 dev lo; exec mono ""$0"" /auto' " & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PcMessenger.exe")) With {.UseShellExecute = False}
         psi.EnvironmentVariables("HOME") = sHome
         psi.EnvironmentVariables("TMPDIR") = sHome
         Using p As Process = Process.Start(psi)
             Try
-                Xdo("search --sync --name 'Registration Reminder' mousemove --window %1 73 163 click 1")
-                Xdo("search --sync --name 'Display Name' mousemove --window %1 161 56 click 1")
+                Messenger.Xdo("search --sync --name 'Registration Reminder' mousemove --window %1 73 163 click 1")
+                Messenger.Xdo("search --sync --name 'Display Name' mousemove --window %1 161 56 click 1")
                 ' Another host's message, sent from a thread that joins the program's network
                 ' namespace, until one is counted unread in the program's title. It goes to the
                 ' tests' host address, 127.0.0.1 on a loopback host, which is the program's too.
@@ -70,9 +63,9 @@ Public Class StartTests
                                                                       End Sub)
                                                send.Start()
                                                send.Join()
-                                               Return Xdo("search --name 'unread\]'").Except(before).Any()
+                                               Return Messenger.Xdo("search --name 'unread\]'").Except(before).Any()
                                            End Function), "no message was counted unread")
-                Assert.True(Messenger.Poll(Function() Not Xdo("search --onlyvisible --name ''").Except(before).Any()), "a window of the program is shown")
+                Assert.True(Messenger.Poll(Function() Not Messenger.Xdo("search --onlyvisible --name ''").Except(before).Any()), "a window of the program is shown")
             Finally
                 If Not p.HasExited Then p.Kill()
                 p.WaitForExit()
