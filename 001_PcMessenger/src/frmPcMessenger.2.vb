@@ -62,6 +62,10 @@ Partial Public Class frmPcMessenger
     ''' </summary>
     Private Sub DisplayGridMessage(ByVal bNewMsg As Boolean, ByVal sUser As String)
         Try
+            ' First and Last Message are off only while their own message is shown; each turns
+            ' itself off after showing it.
+            tsmFirst.Enabled = True
+            tsmLast.Enabled = True
             Dim dv As DataView = CType(dgMessages.DataSource, DataView)
             If dv IsNot Nothing AndAlso dv.RowFilter <> "MType='" & _sSentRec & "'" Then
                 dv.RowFilter = "MType='" & _sSentRec & "'"

@@ -175,6 +175,25 @@ Public Class NetTests
         Assert.Equal(iDistance, m.OnUI(Function() m.Main.spltMain.SplitterDistance))
     End Sub
 
+    ' M5: First and Last Message are off only while their own message is shown, so each works
+    ' again once another row is shown.
+    <Fact>
+    Public Sub FirstAndLastMessageWorkAgainOnceAnotherRowIsShown()
+        Receive("10.77.9.40", "olga", "ends one")
+        Receive("10.77.9.40", "olga", "ends two")
+        ToReceived()
+        For i As Integer = 1 To 2
+            Assert.True(m.OnUI(Function() m.Main.tsmFirst.Enabled))
+            m.OnUI(Function() Messenger.CallPrivate(m.Main, "tsmFirst_Click", Nothing, Nothing))
+            Assert.Equal(m.OnUI(Function() m.Main.dgMessages("DateAndTime", m.Main.dgMessages.Rows.Count - 1).Value), m.OnUI(Function() m.Main.dgMessages("DateAndTime", m.Main.dgMessages.CurrentRow.Index).Value))
+            Show("ends one")
+            Assert.True(m.OnUI(Function() m.Main.tsmLast.Enabled))
+            m.OnUI(Function() Messenger.CallPrivate(m.Main, "tsmLast_Click", Nothing, Nothing))
+            Assert.Equal("ends two", m.OnUI(Function() m.Main.rtfGrdMsg.Text.Trim))
+            Show("ends one")
+        Next
+    End Sub
+
     ' M5: a double-click on the first column's header shows the next folder's messages, once,
     ' whether the runtime raises only MouseDoubleClick for it (Mono) or ColumnHeaderMouseDoubleClick
     ' as well (.NET).
