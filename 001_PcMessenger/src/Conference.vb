@@ -115,8 +115,14 @@ Public Class Conference
         UpdateThread = Nothing
     End Sub
 
+    ' The Udp handlers below are raised on the listener thread; each runs again on the window's
+    ' own thread.
     Private Sub ConferenceUsers(ByVal RemoteHost As String, ByVal RemoteUser As String, _
                      ByVal RecUniqueId As String)
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of String, String, String)(AddressOf ConferenceUsers), RemoteHost, RemoteUser, RecUniqueId)
+            Return
+        End If
         Dim Item As ListViewItem
         Try
             If UCase(RecUniqueId) = UCase(_LocUniqueId) Then
@@ -139,6 +145,10 @@ Public Class Conference
 
     Private Sub ReceiveConference(ByVal RemoteHost As String, ByVal RemoteUser As String, _
                                     ByVal Status As String, ByVal RecUniqueId As String)
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of String, String, String, String)(AddressOf ReceiveConference), RemoteHost, RemoteUser, Status, RecUniqueId)
+            Return
+        End If
         Try
             If UCase(RecUniqueId) = UCase(_LocUniqueId) Then
                 If Status = "ACF" Or Status = "RACF" Then
@@ -167,6 +177,10 @@ Public Class Conference
 
     Private Sub CloseConference(ByVal RemoteHost As String, ByVal RemoteUser As String, _
                                  ByVal RecUniqueId As String)
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of String, String, String)(AddressOf CloseConference), RemoteHost, RemoteUser, RecUniqueId)
+            Return
+        End If
         Try
             If UCase(RecUniqueId) = UCase(_LocUniqueId) Then
                 If lvConnected.Items.ContainsKey(RemoteHost) Then
@@ -179,6 +193,10 @@ Public Class Conference
     End Sub
 
     Private Sub UserLogOut(ByVal RemoteHost As String, ByVal RemoteUser As String)
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of String, String)(AddressOf UserLogOut), RemoteHost, RemoteUser)
+            Return
+        End If
         If lvConnected.Items.ContainsKey(RemoteHost) Then
             lvConnected.Items.RemoveByKey(RemoteHost)
             SetConversationText(Color.Black, RemoteUser & " has left the conference.")
@@ -329,6 +347,10 @@ Public Class Conference
 
     Private Sub Sendfile(ByVal RemoteMachine As String, ByVal RemoteUser As String, ByVal Accept As String, _
                                     ByVal RecUniqueId As String)
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of String, String, String, String)(AddressOf Sendfile), RemoteMachine, RemoteUser, Accept, RecUniqueId)
+            Return
+        End If
         Try
             If UCase(RecUniqueId) = UCase(_LocUniqueId) Then
                 _sReceiveUser = RemoteUser
@@ -354,6 +376,10 @@ Public Class Conference
 
     Private Sub ReceivedFile(ByVal RemoteMachine As String, ByVal RemoteUser As String, _
                                 ByVal Filename As String, ByVal RecUniqueId As String)
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of String, String, String, String)(AddressOf ReceivedFile), RemoteMachine, RemoteUser, Filename, RecUniqueId)
+            Return
+        End If
 
         If UCase(RecUniqueId) = UCase(_LocUniqueId) Then
 

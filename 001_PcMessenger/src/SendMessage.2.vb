@@ -506,10 +506,16 @@ Partial Public Class SendMessage
 
 #Region " User Login/Logout "
 
+    ' Both handlers are raised on the listener thread, and run again on the window's own thread.
+
     ''' <summary>
     ''' Keeps the recipient lists in line with a user logging in.
     ''' </summary>
     Private Sub UserLogIn(ByVal RemoteHost As String, ByVal RemoteUser As String, ByVal DefRemoteUser As String)
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of String, String, String)(AddressOf UserLogIn), RemoteHost, RemoteUser, DefRemoteUser)
+            Return
+        End If
         Try
             If Me.rdoUser.Checked = True Then
                 Try
@@ -551,6 +557,10 @@ Partial Public Class SendMessage
     ''' refilled, and the earlier selection is kept.
     ''' </summary>
     Private Sub UserLogOut(ByVal RemoteHost As String, ByVal RemoteUser As String)
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of String, String)(AddressOf UserLogOut), RemoteHost, RemoteUser)
+            Return
+        End If
         Try
             If Me.rdoUser.Checked = True Then
                 Try

@@ -224,10 +224,13 @@ Partial Public Class frmPcMessenger
                         ' The existing window takes on the incoming id and is brought to the
                         ' front. No new window is opened.
                         CType(frmobj, Chat).LocUniqueId = UniqueId
-                        frmobj.Show()
-                        frmobj.WindowState = FormWindowState.Normal
-                        frmobj.Activate()
-                        frmobj.Focus()
+                        ' The chat runs on a thread of its own, and is brought forward there.
+                        frmobj.BeginInvoke(New MethodInvoker(Sub()
+                                                                 frmobj.Show()
+                                                                 frmobj.WindowState = FormWindowState.Normal
+                                                                 frmobj.Activate()
+                                                                 frmobj.Focus()
+                                                             End Sub))
                         Exit Sub
                     End If
                 End If

@@ -65,7 +65,8 @@ Partial Public Class frmPcMessenger
                             Dim forms As FormCollection = Application.OpenForms
                             For Each tempForm In forms
                                 If UCase(tempForm.Tag) = UCase(sKey) Then
-                                    tempForm.Activate()
+                                    ' The chat runs on a thread of its own, and is activated there.
+                                    tempForm.BeginInvoke(New MethodInvoker(AddressOf tempForm.Activate))
                                 End If
                             Next
                         End If
@@ -236,7 +237,8 @@ Partial Public Class frmPcMessenger
                             Dim forms As FormCollection = Application.OpenForms
                             For Each tempForm In forms
                                 If UCase(tempForm.Tag) = UCase(sKey) Then
-                                    tempForm.Activate()
+                                    ' The chat runs on a thread of its own, and is activated there.
+                                    tempForm.BeginInvoke(New MethodInvoker(AddressOf tempForm.Activate))
                                 End If
                             Next
                         End If
