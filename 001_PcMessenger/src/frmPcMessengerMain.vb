@@ -150,11 +150,22 @@ Partial Public Class frmPcMessenger
                 m_normalHeight = Me.Height
 
                 ' Auto-start with start-minimized leaves only the tray icon, and skips restoring the
-                ' saved layout. The form hides once it is shown, since a hide in Load does not last,
-                ' and hidden it is off the taskbar; ShowInTaskbar is left alone, since under Mono its
-                ' change recreates the handle and raises Load again.
+                ' saved layout. A hide in Load does not last, and one at once after the form is shown
+                ' can come before a window manager shows it, which then leaves an empty frame: the
+                ' form hides once the manager has made it active, or a second after it is shown where
+                ' none does. Hidden it is off the taskbar; ShowInTaskbar is left alone, since under
+                ' Mono its change recreates the handle and raises Load again.
                 If Udp.bAutoStart = True And Udp.bStartMin = True Then
-                    AddHandler Shown, Sub() Hide()
+                    Dim tmrHide As New Windows.Forms.Timer With {.Interval = 1000}
+                    Dim HideOnce As EventHandler = Nothing
+                    HideOnce = Sub()
+                                   RemoveHandler Activated, HideOnce
+                                   tmrHide.Dispose()
+                                   Hide()
+                               End Sub
+                    AddHandler Activated, HideOnce
+                    AddHandler tmrHide.Tick, HideOnce
+                    AddHandler Shown, Sub() tmrHide.Start()
                 Else
 
 
