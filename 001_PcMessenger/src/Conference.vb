@@ -119,12 +119,12 @@ Public Class Conference
     ' own thread.
     Private Sub ConferenceUsers(ByVal RemoteHost As String, ByVal RemoteUser As String, _
                      ByVal RecUniqueId As String)
-        If InvokeRequired Then
-            BeginInvoke(New Action(Of String, String, String)(AddressOf ConferenceUsers), RemoteHost, RemoteUser, RecUniqueId)
-            Return
-        End If
         Dim Item As ListViewItem
         Try
+            If InvokeRequired Then
+                BeginInvoke(New Action(Of String, String, String)(AddressOf ConferenceUsers), RemoteHost, RemoteUser, RecUniqueId)
+                Return
+            End If
             If UCase(RecUniqueId) = UCase(_LocUniqueId) Then
                 For Each Item In lvConnected.Items
                     If UCase(Item.Name) <> UCase(RemoteHost) Then
@@ -145,11 +145,11 @@ Public Class Conference
 
     Private Sub ReceiveConference(ByVal RemoteHost As String, ByVal RemoteUser As String, _
                                     ByVal Status As String, ByVal RecUniqueId As String)
-        If InvokeRequired Then
-            BeginInvoke(New Action(Of String, String, String, String)(AddressOf ReceiveConference), RemoteHost, RemoteUser, Status, RecUniqueId)
-            Return
-        End If
         Try
+            If InvokeRequired Then
+                BeginInvoke(New Action(Of String, String, String, String)(AddressOf ReceiveConference), RemoteHost, RemoteUser, Status, RecUniqueId)
+                Return
+            End If
             If UCase(RecUniqueId) = UCase(_LocUniqueId) Then
                 If Status = "ACF" Or Status = "RACF" Then
                     If lvConnected.Items.ContainsKey(RemoteHost) = False And RemoteHost <> Udp._LocalMachine Then
@@ -177,11 +177,11 @@ Public Class Conference
 
     Private Sub CloseConference(ByVal RemoteHost As String, ByVal RemoteUser As String, _
                                  ByVal RecUniqueId As String)
-        If InvokeRequired Then
-            BeginInvoke(New Action(Of String, String, String)(AddressOf CloseConference), RemoteHost, RemoteUser, RecUniqueId)
-            Return
-        End If
         Try
+            If InvokeRequired Then
+                BeginInvoke(New Action(Of String, String, String)(AddressOf CloseConference), RemoteHost, RemoteUser, RecUniqueId)
+                Return
+            End If
             If UCase(RecUniqueId) = UCase(_LocUniqueId) Then
                 If lvConnected.Items.ContainsKey(RemoteHost) Then
                     lvConnected.Items.RemoveByKey(RemoteHost)
@@ -347,11 +347,11 @@ Public Class Conference
 
     Private Sub Sendfile(ByVal RemoteMachine As String, ByVal RemoteUser As String, ByVal Accept As String, _
                                     ByVal RecUniqueId As String)
-        If InvokeRequired Then
-            BeginInvoke(New Action(Of String, String, String, String)(AddressOf Sendfile), RemoteMachine, RemoteUser, Accept, RecUniqueId)
-            Return
-        End If
         Try
+            If InvokeRequired Then
+                BeginInvoke(New Action(Of String, String, String, String)(AddressOf Sendfile), RemoteMachine, RemoteUser, Accept, RecUniqueId)
+                Return
+            End If
             If UCase(RecUniqueId) = UCase(_LocUniqueId) Then
                 _sReceiveUser = RemoteUser
                 _sReceiveMachine = RemoteMachine

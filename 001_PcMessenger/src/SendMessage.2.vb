@@ -512,11 +512,11 @@ Partial Public Class SendMessage
     ''' Keeps the recipient lists in line with a user logging in.
     ''' </summary>
     Private Sub UserLogIn(ByVal RemoteHost As String, ByVal RemoteUser As String, ByVal DefRemoteUser As String)
-        If InvokeRequired Then
-            BeginInvoke(New Action(Of String, String, String)(AddressOf UserLogIn), RemoteHost, RemoteUser, DefRemoteUser)
-            Return
-        End If
         Try
+            If InvokeRequired Then
+                BeginInvoke(New Action(Of String, String, String)(AddressOf UserLogIn), RemoteHost, RemoteUser, DefRemoteUser)
+                Return
+            End If
             If Me.rdoUser.Checked = True Then
                 Try
                     ' The dropdown is refilled only when this user is missing from it, and the
@@ -557,11 +557,11 @@ Partial Public Class SendMessage
     ''' refilled, and the earlier selection is kept.
     ''' </summary>
     Private Sub UserLogOut(ByVal RemoteHost As String, ByVal RemoteUser As String)
-        If InvokeRequired Then
-            BeginInvoke(New Action(Of String, String)(AddressOf UserLogOut), RemoteHost, RemoteUser)
-            Return
-        End If
         Try
+            If InvokeRequired Then
+                BeginInvoke(New Action(Of String, String)(AddressOf UserLogOut), RemoteHost, RemoteUser)
+                Return
+            End If
             If Me.rdoUser.Checked = True Then
                 Try
                     Dim sVal As String = ""
