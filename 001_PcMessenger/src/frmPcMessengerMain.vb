@@ -296,6 +296,11 @@ Partial Public Class frmPcMessenger
                 End If
 
             End If
+            ' Chat and conference windows run on threads of their own: each is closed on its own
+            ' thread, so that its message loop ends and the program can end.
+            For Each frm As Form In New ArrayList(Application.OpenForms)
+                If frm.InvokeRequired Then frm.Invoke(New MethodInvoker(AddressOf frm.Close))
+            Next
             ' Logout is sent while the UDP client is still open.
             Udp.startUDPSend(Udp._sLogoutMessage, "", False)
             Udp.dsMessage.WriteXml(XMLWriter.MMESSAGE)
