@@ -19,9 +19,7 @@ Public Class ChatTests
 
     ' A window whose thread has no message loop left fails the test rather than holds it up.
     Private Shared Function Conversation(ByVal f As Form) As String
-        Dim r As IAsyncResult = f.BeginInvoke(New Func(Of String)(Function() Messenger.Control(f, "txtConversation").Text))
-        If Not r.AsyncWaitHandle.WaitOne(30000) Then Throw New TimeoutException("the window's thread runs no message loop")
-        Return CStr(f.EndInvoke(r))
+        Return Messenger.OnThreadOf(f, Function() Messenger.Control(f, "txtConversation").Text)
     End Function
 
     Private Sub CloseForm(ByVal f As Form)

@@ -44,10 +44,16 @@ Public Class Messenger
 
     ''' <summary>Runs f on the main window's thread; a test fails rather than waits on it for ever.</summary>
     Public Function OnUI(Of T)(ByVal f As Func(Of T)) As T
-        If Not Main.InvokeRequired Then Return f()
-        Dim r As IAsyncResult = Main.BeginInvoke(f)
-        If Not r.AsyncWaitHandle.WaitOne(30000) Then Throw New TimeoutException("the main window's thread is held up, by a message box or a hang")
-        Return CType(Main.EndInvoke(r), T)
+        Return OnThreadOf(Main, f)
+    End Function
+
+    ''' <summary>Runs f on the thread of window w, for at most 30 s: held up by a message box or a
+    ''' hang, or with no message loop left, it fails the test.</summary>
+    Public Shared Function OnThreadOf(Of T)(ByVal w As Control, ByVal f As Func(Of T)) As T
+        If Not w.InvokeRequired Then Return f()
+        Dim r As IAsyncResult = w.BeginInvoke(f)
+        If Not r.AsyncWaitHandle.WaitOne(30000) Then Throw New TimeoutException("the thread of " & w.Name & " is held up, by a message box or a hang, or runs no message loop")
+        Return CType(w.EndInvoke(r), T)
     End Function
 
     ''' <summary>Waits up to 15 s for a condition read on the main window's thread.</summary>
