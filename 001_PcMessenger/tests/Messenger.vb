@@ -85,9 +85,12 @@ Public Class Messenger
         End Using
     End Sub
 
-    ''' <summary>Runs xdotool on the tests' display (for at most 60 s) and returns the windows it lists.</summary>
-    Public Shared Function Xdo(ByVal sArgs As String) As String()
-        Using p As Process = Process.Start(New ProcessStartInfo("timeout", "60 xdotool " & sArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+    ''' <summary>Runs xdotool (for at most 60 s) on the tests' display, or on sDisplay where one
+    ''' is given, and returns the windows it lists.</summary>
+    Public Shared Function Xdo(ByVal sArgs As String, Optional ByVal sDisplay As String = Nothing) As String()
+        Dim psi As New ProcessStartInfo("timeout", "60 xdotool " & sArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        If sDisplay IsNot Nothing Then psi.EnvironmentVariables("DISPLAY") = sDisplay
+        Using p As Process = Process.Start(psi)
             Return p.StandardOutput.ReadToEnd().Split(New Char() {ChrW(10)}, StringSplitOptions.RemoveEmptyEntries)
         End Using
     End Function

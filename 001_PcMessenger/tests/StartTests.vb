@@ -32,9 +32,12 @@ Public Class StartTests
 
     ' Runs job with the built program on a host of its own, since the shared main window holds the
     ' ports here: a network namespace of this run, made as lan.sh makes a loopback host. Its HOME
-    ' holds Settings.xml with pop-up off and "Start PcMessenger minimized" as given. The trial dialog
-    ' and the first run's name dialog are answered by clicks as a user answers them.
-    Private Shared Sub WithProgram(ByVal bStartMin As Boolean, ByVal sArgs As String, ByVal job As Action(Of Process))
+    ' holds Settings.xml with pop-up off and "Start PcMessenger minimized" as given. It shows its
+    ' windows on a display of its own, an Xvfb started here, which job gets: on the tests' display the
+    ' shared main window lies at the same place as the program's, and a click could reach either. The
+    ' trial dialog and the first run's name dialog are answered by clicks as a user answers them, once
+    ' each is shown.
+    Private Shared Sub WithProgram(ByVal bStartMin As Boolean, ByVal sArgs As String, ByVal job As Action(Of Process, String))
         Dim sHome As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Dim sSettings As String = sHome & "/.config/PcMessenger/PcMessenger/1.5/XML/Settings"
         Directory.CreateDirectory(sSettings)
@@ -42,14 +45,19 @@ Public Class StartTests
         Dim psi As New ProcessStartInfo("unshare", "--net sh -c 'ip link set lo up; ip link set lo multicast on; ip route add 224.0.0.0/4 dev lo; exec mono ""$0"" " & sArgs & "' " & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PcMessenger.exe")) With {.UseShellExecute = False}
         psi.EnvironmentVariables("HOME") = sHome
         psi.EnvironmentVariables("TMPDIR") = sHome
+        Dim xvfb As Process = Process.Start(New ProcessStartInfo("Xvfb", "-displayfd 1 -screen 0 1280x900x24 -nolisten tcp") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim sDisplay As String = ":" & xvfb.StandardOutput.ReadLine()
+        psi.EnvironmentVariables("DISPLAY") = sDisplay
         Using p As Process = Process.Start(psi)
             Try
-                Messenger.Xdo("search --sync --name 'Registration Reminder' mousemove --window %1 73 163 click 1")
-                Messenger.Xdo("search --sync --name 'Display Name' mousemove --window %1 161 56 click 1")
-                job(p)
+                Messenger.Xdo("search --sync --onlyvisible --name 'Registration Reminder' mousemove --window %1 73 163 click 1", sDisplay)
+                Messenger.Xdo("search --sync --onlyvisible --name 'Display Name' mousemove --window %1 161 56 click 1", sDisplay)
+                job(p, sDisplay)
             Finally
                 If Not p.HasExited Then p.Kill()
                 p.WaitForExit()
+                xvfb.Kill()
+                xvfb.Dispose()
                 Directory.Delete(sHome, True)
             End Try
         End Using
@@ -73,13 +81,14 @@ Public Class StartTests
     ' in its title.
     <Fact>
     Public Sub AutoStartMinimizedShowsNoWindowAndReceives()
-        Dim before As String() = Messenger.Xdo("search --name ''")
-        WithProgram(True, "/auto", Sub(p)
+        WithProgram(True, "/auto", Sub(p, sDisplay)
                                        Assert.True(Messenger.Poll(Function()
                                                                       SendTo(p, "RM", "10.77.9.41", "olga", "while hidden", "{\rtf1\ansi while hidden\par}", DateTime.UtcNow.ToString("yyyy-MM-ddTHH:mm:ss"), "", "R")
-                                                                      Return Messenger.Xdo("search --name 'unread\]'").Except(before).Any()
+                                                                      Return Messenger.Xdo("search --name 'unread\]'", sDisplay).Any()
                                                                   End Function), "no message was counted unread")
-                                       Assert.True(Messenger.Poll(Function() Not Messenger.Xdo("search --onlyvisible --name ''").Except(before).Any()), "a window of the program is shown")
+                                       ' Every window on the program's display but its root window is the program's.
+                                       Dim root As String() = Messenger.Xdo("search --maxdepth 0 --name ''", sDisplay)
+                                       Assert.True(Messenger.Poll(Function() Not Messenger.Xdo("search --onlyvisible --name ''", sDisplay).Except(root).Any()), "a window of the program is shown")
                                    End Sub)
     End Sub
 
@@ -87,15 +96,16 @@ Public Class StartTests
     ' program ends only when that thread's message loop has ended too.
     <Fact>
     Public Sub CloseWithAChatOpenEndsTheProgram()
-        Dim before As String() = Messenger.Xdo("search --name ''")
-        WithProgram(False, "", Sub(p)
+        WithProgram(False, "", Sub(p, sDisplay)
                                    Assert.True(Messenger.Poll(Function()
                                                                   SendTo(p, "OM", "10.77.9.42", "olga", "{\rtf1\ansi a chat\par}", "olga10.77.9.42|x")
-                                                                  Return Messenger.Xdo("search --onlyvisible --name 'Chat - olga'").Any()
+                                                                  Return Messenger.Xdo("search --onlyvisible --name 'Chat - olga'", sDisplay).Any()
                                                               End Function), "no chat opened")
-                                   ' The toolbar's Close of the program's main window, clicked as a user clicks it.
-                                   Dim sMain As String = Messenger.Xdo("search --onlyvisible --name '^PcMessenger'").Except(before).Single()
-                                   Messenger.Xdo("windowraise " & sMain & " mousemove --window " & sMain & " 560 37 click 1")
+                                   ' The toolbar's Close of the program's main window, clicked as a user clicks it. It lies
+                                   ' where the tests' own main window has it: the same toolbar, laid out in this machine's fonts.
+                                   Dim sMain As String = Messenger.Xdo("search --onlyvisible --name '^PcMessenger'", sDisplay).Single()
+                                   Dim r As Drawing.Rectangle = m.OnUI(Function() m.Main.tsBtnExit.Bounds)
+                                   Messenger.Xdo("windowraise " & sMain & " mousemove --window " & sMain & " " & (r.X + r.Width \ 2) & " " & (r.Y + r.Height \ 2) & " click 1", sDisplay)
                                    Assert.True(p.WaitForExit(15000), "the program did not end")
                                End Sub)
     End Sub
