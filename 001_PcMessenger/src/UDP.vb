@@ -89,7 +89,6 @@ Module Udp
             localEndPoint = New IPEndPoint(IPAddress.Any, _iPort)
             oEncoding = Encoding.Unicode
             Do While _bFlag = True
-                Application.DoEvents()
                 If IsNothing(_oUDPClient) = False Then
                     Dim bytReceived As Byte()
                     Try

@@ -26,6 +26,23 @@ Public Class StartTests
         Assert.True(m.WaitFor(Function() Not m.Main.lvConnected.Items.ContainsKey("10.77.9.9")))
     End Sub
 
+    ' M2: the UDP listener leaves window events to the windows' own threads. Under Mono, events
+    ' pumped on the listener's thread as well ended it at random ("Collection was modified") while
+    ' logins came in and the window changed, here by showing and hiding the users (Alt+U).
+    <Fact>
+    Public Sub ManyLoginsAndLogoutsLeaveTheMainWindowWorking()
+        For i As Integer = 1 To 1000
+            Messenger.SendUdp("LI", "10.77.9.10", "hal", "hal")
+            Messenger.SendUdp("LO", "10.77.9.10", "hal", "hal")
+            If i Mod 2 = 0 Then m.OnUI(Function() Messenger.CallPrivate(m.Main, "btnShowUser_Click", Nothing, Nothing))
+            Thread.Sleep(2)
+        Next
+        Messenger.SendUdp("LI", "10.77.9.10", "hal", "hal")
+        Assert.True(m.WaitFor(Function() m.Main.lvConnected.Items.ContainsKey("10.77.9.10")))
+        Messenger.SendUdp("LO", "10.77.9.10", "hal", "hal")
+        Assert.True(m.WaitFor(Function() Not m.Main.lvConnected.Items.ContainsKey("10.77.9.10")))
+    End Sub
+
     <DllImport("libc")>
     Private Shared Function setns(ByVal fd As Integer, ByVal nstype As Integer) As Integer
     End Function
