@@ -53,7 +53,8 @@ Public Class StartTests
     ' windows on a display of its own, an Xvfb started here, which job gets: on the tests' display the
     ' shared main window lies at the same place as the program's, and a click could reach either. The
     ' trial dialog and the first run's name dialog are answered by clicks as a user answers them, once
-    ' each is shown.
+    ' each is shown; each is looked for by its whole title, since a label such as "Display Name :"
+    ' is a window of its own and can be shown before the dialog has its title.
     Private Shared Sub WithProgram(ByVal bStartMin As Boolean, ByVal sArgs As String, ByVal job As Action(Of Process, String))
         Dim sHome As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Dim sSettings As String = sHome & "/.config/PcMessenger/PcMessenger/1.5/XML/Settings"
@@ -67,8 +68,8 @@ Public Class StartTests
         psi.EnvironmentVariables("DISPLAY") = sDisplay
         Using p As Process = Process.Start(psi)
             Try
-                Messenger.Xdo("search --sync --onlyvisible --name 'Registration Reminder' mousemove --window %1 73 163 click 1", sDisplay)
-                Messenger.Xdo("search --sync --onlyvisible --name 'Display Name' mousemove --window %1 161 56 click 1", sDisplay)
+                Messenger.Xdo("search --sync --onlyvisible --name '^PcMessenger Registration Reminder$' mousemove --window %1 73 163 click 1", sDisplay)
+                Messenger.Xdo("search --sync --onlyvisible --name '^PcMessenger - Display Name$' mousemove --window %1 161 56 click 1", sDisplay)
                 job(p, sDisplay)
             Finally
                 If Not p.HasExited Then p.Kill()
