@@ -51,11 +51,9 @@ Public Class Conference
 
             If _bNewConference = True Then
                 _sMessage = _sSendUser & " has sent conference invitation. Do you want to accept the invitation ?"
-                UpdateThread = New Thread(AddressOf BuildControl)
-                UpdateThread.IsBackground = True
-                UpdateThread.Name = "UpdateThread"
-                UpdateThread.Start()
-                UpdateThread.Join()
+                ' Built on the window's own thread: under Mono, controls and fonts made on a thread
+                ' that does not own the window can corrupt the heap.
+                BuildControl()
             End If
 
             ItemsAdded = XMLWriter.LoadImages

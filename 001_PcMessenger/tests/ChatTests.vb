@@ -17,13 +17,17 @@ Public Class ChatTests
         Return m.OnUI(Function() Application.OpenForms.Cast(Of Form)().Where(Function(f) TypeOf f Is T AndAlso (tag Is Nothing OrElse CStr(f.Tag) = tag)).ToList())
     End Function
 
-    ' A window whose thread has no message loop left fails the test rather than holds it up.
+    ' A window whose thread has no message loop left fails the test rather than holds it up, here
+    ' and in CloseForm.
     Private Shared Function Conversation(ByVal f As Form) As String
         Return Messenger.OnThreadOf(f, Function() Messenger.Control(f, "txtConversation").Text)
     End Function
 
     Private Sub CloseForm(ByVal f As Form)
-        f.Invoke(New MethodInvoker(AddressOf f.Close))
+        Messenger.OnThreadOf(f, Function()
+                                    f.Close()
+                                    Return True
+                                End Function)
     End Sub
 
     <Fact>

@@ -34,7 +34,12 @@ Public Class Messenger
                                  answer.Start()
                                  Main = New frmPcMessenger
                                  AddHandler Main.Shown, Sub() ready.Set()
-                                 Application.Run(Main)
+                                 Try
+                                     Application.Run(Main)
+                                 Catch ex As Exception When Not TypeOf ex Is ThreadAbortException
+                                     ' The run's output tells why the tests after this one find the window held up.
+                                     Console.Error.WriteLine("The main window's message loop ended: " & ex.ToString())
+                                 End Try
                              End Sub)
         ui.SetApartmentState(ApartmentState.STA)
         ui.IsBackground = True
