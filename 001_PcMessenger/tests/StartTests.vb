@@ -68,8 +68,8 @@ Public Class StartTests
         psi.EnvironmentVariables("DISPLAY") = sDisplay
         Using p As Process = Process.Start(psi)
             Try
-                Messenger.Xdo("search --sync --onlyvisible --name '^PcMessenger Registration Reminder$' mousemove --window %1 73 163 click 1", sDisplay)
-                Messenger.Xdo("search --sync --onlyvisible --name '^PcMessenger - Display Name$' mousemove --window %1 161 56 click 1", sDisplay)
+                Messenger.Xdo("mousemove --window " & Shown("^PcMessenger Registration Reminder$", sDisplay) & " 73 163 click 1", sDisplay)
+                Messenger.Xdo("mousemove --window " & Shown("^PcMessenger - Display Name$", sDisplay) & " 161 56 click 1", sDisplay)
                 job(p, sDisplay)
             Finally
                 If Not p.HasExited Then p.Kill()
@@ -80,6 +80,18 @@ Public Class StartTests
             End Try
         End Using
     End Sub
+
+    ' The window of this title once it is shown, within a minute. xdotool ends at once on an X error
+    ' when a window it reads is destroyed meanwhile, as the program's windows are while it starts and
+    ' answers its dialogs; the search then goes on.
+    Private Shared Function Shown(ByVal sTitle As String, ByVal sDisplay As String) As String
+        Dim dEnd As DateTime = DateTime.Now.AddMinutes(1)
+        Do
+            Dim w As String() = Messenger.Xdo("search --sync --onlyvisible --name '" & sTitle & "'", sDisplay)
+            If w.Any() Then Return w(0)
+        Loop While DateTime.Now < dEnd
+        Throw New TimeoutException(sTitle & " was not shown")
+    End Function
 
     ' Another host's datagram, sent from a thread that joins the program's network namespace. It goes
     ' to the tests' host address, 127.0.0.1 on a loopback host, which is the program's too.
