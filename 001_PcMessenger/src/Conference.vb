@@ -1,4 +1,3 @@
-Imports System.Threading
 Imports System.Net.Sockets
 Imports System.IO
 Imports PcMessenger.UploadFile
@@ -10,7 +9,6 @@ Public Class Conference
     Private _sReceiveMachine, _sReceiveUser As String
     Private _bNewConference As Boolean
     Private pnlFile As Panel
-    Private UpdateThread As Thread = Nothing
     Private CallAddControlToRichText As New MethodInvoker(AddressOf AddControlToRichText)
     Private ofrm As FrmPreset
     Private _sTempUId As String
@@ -90,7 +88,6 @@ Public Class Conference
             If Not IsNothing(ofrm) Then
                 ofrm.Close()
             End If
-            ReleaseThread()
 
             RemoveHandler Udp.ReceiveConference, AddressOf ReceiveConference
             RemoveHandler Udp.CloseConference, AddressOf CloseConference
@@ -103,14 +100,6 @@ Public Class Conference
         Catch ex As Exception
             ShowError(ex.Message, MsgBoxStyle.Critical)
         End Try
-    End Sub
-
-    Private Sub ReleaseThread()
-        If Not IsNothing(UpdateThread) AndAlso UpdateThread.IsAlive() Then
-            UpdateThread.Join()
-            UpdateThread.Abort()
-        End If
-        UpdateThread = Nothing
     End Sub
 
     ' The Udp handlers below are raised on the listener thread; each runs again on the window's
@@ -481,7 +470,6 @@ Public Class Conference
             Udp.startUDPSend(_sOutgoingMessage, _sSendMachine, True)
             _bNewConference = False
         End If
-        UpdateThread = Nothing
     End Sub
 
     Private Sub lnkCancelFile_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
@@ -494,7 +482,6 @@ Public Class Conference
             Udp.startUDPSend(_sOutgoingMessage, _sSendMachine, True)
             Me.Close()
         End If
-        UpdateThread = Nothing
     End Sub
 
     Private Sub tsBtnPreset_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsBtnPreset.CheckStateChanged
