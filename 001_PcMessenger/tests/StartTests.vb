@@ -133,7 +133,13 @@ Public Class StartTests
                                                               End Function), "no chat opened")
                                    ' The toolbar's Close of the program's main window, clicked as a user clicks it. It lies
                                    ' where the tests' own main window has it: the same toolbar, laid out in this machine's fonts.
-                                   Dim sMain As String = Messenger.Xdo("search --onlyvisible --name '^PcMessenger'", sDisplay).Single()
+                                   ' A search that xdotool ends on an X error lists nothing, and is made again.
+                                   Dim sFound As String() = {}
+                                   Assert.True(Messenger.Poll(Function()
+                                                                  sFound = Messenger.Xdo("search --onlyvisible --name '^PcMessenger'", sDisplay)
+                                                                  Return sFound.Any()
+                                                              End Function), "no main window")
+                                   Dim sMain As String = sFound.Single()
                                    Dim r As Drawing.Rectangle = m.OnUI(Function() m.Main.tsBtnExit.Bounds)
                                    Messenger.Xdo("windowraise " & sMain & " mousemove --window " & sMain & " " & (r.X + r.Width \ 2) & " " & (r.Y + r.Height \ 2) & " click 1", sDisplay)
                                    Assert.True(p.WaitForExit(15000), "the program did not end")
