@@ -17,10 +17,15 @@ Public Class ChatTests
         Return m.OnUI(Function() Application.OpenForms.Cast(Of Form)().Where(Function(f) TypeOf f Is T AndAlso (tag Is Nothing OrElse CStr(f.Tag) = tag)).ToList())
     End Function
 
-    ' A window whose thread has no message loop left fails the test rather than holds it up, here
-    ' and in CloseForm.
+    ' A window whose thread has no message loop left fails the test rather than holds it up, here,
+    ' in Holds and in CloseForm.
     Private Shared Function Conversation(ByVal f As Form) As String
         Return Messenger.OnThreadOf(f, Function() Messenger.Control(f, "txtConversation").Text)
+    End Function
+
+    ' Whether window f holds a control of this name, read on the window's own thread.
+    Private Shared Function Holds(ByVal f As Form, ByVal name As String) As Boolean
+        Return Messenger.OnThreadOf(f, Function() f.Controls.Find(name, True).Length = 1)
     End Function
 
     Private Sub CloseForm(ByVal f As Form)
@@ -97,7 +102,7 @@ Public Class ChatTests
                                            f.Show()
                                            Return f
                                        End Function)
-        Dim users As ListView = CType(Messenger.Control(conf, "lvConnected"), ListView)
+        Dim users As ListView = m.OnUI(Function() CType(Messenger.Control(conf, "lvConnected"), ListView))
         Messenger.SendUdp("AC", "10.77.9.5", "erin", "ACF", id)
         Messenger.SendUdp("AC", "10.77.9.4", "fred", "DCF", id)
         Messenger.SendUdp("AC", "10.77.9.3", "gus", "ACF", id)
@@ -123,7 +128,7 @@ Public Class ChatTests
     Public Sub AnInvitationOpensAConferenceThatDecliningCloses()
         ' The inviter is this host itself, so that the answer reaches a listening host.
         Messenger.SendUdp("CF", Udp._LocalMachine, "ivan", "Join My Conference..", "15122026090003")
-        Assert.True(Messenger.Poll(Function() Open(Of Conference)().Count = 1 AndAlso Open(Of Conference)()(0).Controls.Find("lblMessage", True).Length = 1))
+        Assert.True(Messenger.Poll(Function() Open(Of Conference)().Count = 1 AndAlso Holds(Open(Of Conference)()(0), "lblMessage")))
         Dim conf As Form = Open(Of Conference)()(0)
         Assert.Equal("ivan has sent conference invitation. Do you want to accept the invitation ?", CStr(conf.Invoke(New Func(Of String)(Function() Messenger.Control(conf, "lblMessage").Text))))
         conf.Invoke(New MethodInvoker(Sub() Messenger.CallPrivate(conf, "lnkCancelFile_LinkClicked", Nothing, Nothing)))
@@ -133,7 +138,7 @@ Public Class ChatTests
     <Fact>
     Public Sub AnInvitationShowsTheNoteTheInviterWrote()
         Messenger.SendUdp("CF", Udp._LocalMachine, "ivan", "Budget at 3, bring the figures", "15122026090004")
-        Assert.True(Messenger.Poll(Function() Open(Of Conference)().Count = 1 AndAlso Open(Of Conference)()(0).Controls.Find("lblNote", True).Length = 1))
+        Assert.True(Messenger.Poll(Function() Open(Of Conference)().Count = 1 AndAlso Holds(Open(Of Conference)()(0), "lblNote")))
         Dim conf As Form = Open(Of Conference)()(0)
         Assert.Equal("Budget at 3, bring the figures", CStr(conf.Invoke(New Func(Of String)(Function() Messenger.Control(conf, "lblNote").Text))))
         CloseForm(conf)
@@ -151,7 +156,7 @@ Public Class ChatTests
         Dim invite As Form = Open(Of Invite)()(0)
         invite.Invoke(New MethodInvoker(Sub() Messenger.Click(invite, "btnInvite")))
         ' This host's own invitation is closed unanswered; the conference it started stays.
-        Dim invited As Func(Of Form, Boolean) = Function(f) f.Controls.Find("lblMessage", True).Length = 1
+        Dim invited As Func(Of Form, Boolean) = Function(f) Holds(f, "lblMessage")
         Assert.True(Messenger.Poll(Function() Open(Of Conference)().Count = 2 AndAlso Open(Of Conference)().Any(invited)))
         CloseForm(Open(Of Conference)().First(invited))
         CloseForm(chat)
