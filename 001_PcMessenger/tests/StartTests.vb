@@ -68,8 +68,8 @@ Public Class StartTests
         psi.EnvironmentVariables("DISPLAY") = sDisplay
         Using p As Process = Process.Start(psi)
             Try
-                Messenger.Xdo("mousemove --window " & Shown("^PcMessenger Registration Reminder$", sDisplay) & " 73 163 click 1", sDisplay)
-                Messenger.Xdo("mousemove --window " & Shown("^PcMessenger - Display Name$", sDisplay) & " 161 56 click 1", sDisplay)
+                Messenger.Xdo("mousemove --window " & Shown("^PcMessenger Registration Reminder$", sDisplay)(0) & " 73 163 click 1", sDisplay)
+                Messenger.Xdo("mousemove --window " & Shown("^PcMessenger - Display Name$", sDisplay)(0) & " 161 56 click 1", sDisplay)
                 job(p, sDisplay)
             Finally
                 If Not p.HasExited Then p.Kill()
@@ -81,14 +81,14 @@ Public Class StartTests
         End Using
     End Sub
 
-    ' The window of this title once it is shown, within a minute. xdotool ends at once on an X error
+    ' The windows of this title once one is shown, within a minute. xdotool ends at once on an X error
     ' when a window it reads is destroyed meanwhile, as the program's windows are while it starts and
     ' answers its dialogs; the search then goes on.
-    Private Shared Function Shown(ByVal sTitle As String, ByVal sDisplay As String) As String
+    Private Shared Function Shown(ByVal sTitle As String, ByVal sDisplay As String) As String()
         Dim dEnd As DateTime = DateTime.Now.AddMinutes(1)
         Do
             Dim w As String() = Messenger.Xdo("search --sync --onlyvisible --name '" & sTitle & "'", sDisplay)
-            If w.Any() Then Return w(0)
+            If w.Any() Then Return w
         Loop While DateTime.Now < dEnd
         Throw New TimeoutException(sTitle & " was not shown")
     End Function
@@ -133,13 +133,7 @@ Public Class StartTests
                                                               End Function), "no chat opened")
                                    ' The toolbar's Close of the program's main window, clicked as a user clicks it. It lies
                                    ' where the tests' own main window has it: the same toolbar, laid out in this machine's fonts.
-                                   ' A search that xdotool ends on an X error lists nothing, and is made again.
-                                   Dim sFound As String() = {}
-                                   Assert.True(Messenger.Poll(Function()
-                                                                  sFound = Messenger.Xdo("search --onlyvisible --name '^PcMessenger'", sDisplay)
-                                                                  Return sFound.Any()
-                                                              End Function), "no main window")
-                                   Dim sMain As String = sFound.Single()
+                                   Dim sMain As String = Shown("^PcMessenger", sDisplay).Single()
                                    Dim r As Drawing.Rectangle = m.OnUI(Function() m.Main.tsBtnExit.Bounds)
                                    Messenger.Xdo("windowraise " & sMain & " mousemove --window " & sMain & " " & (r.X + r.Width \ 2) & " " & (r.Y + r.Height \ 2) & " click 1", sDisplay)
                                    Assert.True(p.WaitForExit(15000), "the program did not end")
