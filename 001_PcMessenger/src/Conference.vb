@@ -82,7 +82,7 @@ Public Class Conference
                                                 Udp._LocalUser & Udp.SPL & _LocUniqueId
                 Udp.startUDPSend(_sOutgoingMessage, "", True)
             End If
-            If Me.Location.X > 0 And Me.Location.Y Then
+            If Me.Location.X > 0 And Me.Location.Y > 0 Then
                 XMLWriter.WriteToScreenSettings(Udp._LocalUser, Me.Location.X, Me.Location.Y, Me.ClientSize.Width, Me.ClientSize.Height, spltConference.SplitterDistance, "Conference")
             End If
             If Not IsNothing(ofrm) Then
@@ -234,15 +234,13 @@ Public Class Conference
 
     Private Sub Color_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnColor.Click
         Dim ColorBox As New ColorDialog
-        ColorBox.ShowDialog()
-        txtMessages.SelectionColor = ColorBox.Color
+        If ColorBox.ShowDialog() = DialogResult.OK Then txtMessages.SelectionColor = ColorBox.Color
         ColorBox.Dispose()
     End Sub
 
     Private Sub Font_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnFont.Click
         Dim FontBox As New System.Windows.Forms.FontDialog
-        FontBox.ShowDialog()
-        txtMessages.SelectionFont = FontBox.Font
+        If FontBox.ShowDialog() = DialogResult.OK Then txtMessages.SelectionFont = FontBox.Font
         FontBox.Dispose()
     End Sub
 

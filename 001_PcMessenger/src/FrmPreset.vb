@@ -84,7 +84,7 @@ Public Class FrmPreset
                 tscboSize.SelectedItem = 9
             End If
 
-            rtfPresetMsg.Font = New Font(Udp.sFontName, (CSng(Udp.sFontSize)))
+            rtfPresetMsg.Font = New Font(Udp.sFontName, CSng(IIf(Udp.sFontSize.Length <> 0, Udp.sFontSize, 9)))
 
             dgPreset.Focus()
 
@@ -210,7 +210,7 @@ Public Class FrmPreset
 
                             rtfMsgs.SelectAll()
                             rtfMsgs.SelectionColor = Color.Green
-                            rtfMsgs.SelectionFont = New Font(New FontFamily(Udp.sFontName), System.Convert.ToSingle(Udp.sFontSize), FontStyle.Regular)
+                            rtfMsgs.SelectionFont = New Font(New FontFamily(Udp.sFontName), System.Convert.ToSingle(IIf(Udp.sFontSize.Length <> 0, Udp.sFontSize, 9)), FontStyle.Regular)
                             rtfMsgs.DeselectAll()
 
                             ' The preset's RTF is added on a new line below the green quoted
@@ -324,9 +324,9 @@ Public Class FrmPreset
                 If e.KeyData = System.Windows.Forms.Keys.Enter And grpRtf.Visible = False Then
                     If dgPreset.RowCount > 0 Then dgPreset_CellDoubleClick(Nothing, Nothing)
                     e.Handled = True
-                ElseIf e.KeyData = System.Windows.Forms.Keys.Insert Then
+                ElseIf e.KeyData = System.Windows.Forms.Keys.Insert And grpRtf.Visible = False Then
                     Call tsBtnEdit_Click(Nothing, Nothing)
-                ElseIf e.KeyData = System.Windows.Forms.Keys.Add Or e.KeyData = System.Windows.Forms.Keys.Oemplus Then
+                ElseIf (e.KeyData = System.Windows.Forms.Keys.Add Or e.KeyData = System.Windows.Forms.Keys.Oemplus) And grpRtf.Visible = False Then
                     Call tsBtnAdd_Click(Nothing, Nothing)
                 ElseIf (e.KeyData = System.Windows.Forms.Keys.Delete Or e.KeyData = System.Windows.Forms.Keys.OemMinus Or e.KeyData = System.Windows.Forms.Keys.Subtract Or e.KeyData = System.Windows.Forms.Keys.Decimal) And grpRtf.Visible = False Then
                     Call tsBtnDelete_Click(Nothing, Nothing)
@@ -372,7 +372,7 @@ Public Class FrmPreset
 
     Private Sub AddPresetMsg()
         Try
-            Dim lngMsgID As String = Format(Now, "ddMMyyyyhhmmss")
+            Dim lngMsgID As String = Format(Now, "ddMMyyyyHHmmss")
             Dim nR As DataRow = dsXml.Tables(0).NewRow
 
             ' Edit and Delete find rows by this ID text, which comes from the local clock to the
@@ -445,8 +445,7 @@ Public Class FrmPreset
 
     Private Sub Color_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnColor.Click
         Dim c As ColorDialog = New ColorDialog
-        c.ShowDialog()
-        rtfPresetMsg.SelectionColor = c.Color
+        If c.ShowDialog() = DialogResult.OK Then rtfPresetMsg.SelectionColor = c.Color
         rtfPresetMsg.Focus()
         c.Dispose()
     End Sub
@@ -458,7 +457,7 @@ Public Class FrmPreset
                 ' flag as it was.
                 style = style Or FontStyle.Bold
             Else
-                style = style Xor FontStyle.Bold
+                style = style And Not FontStyle.Bold
             End If
 
             ' SelectionFont is Nothing when the selection mixes fonts. The combo boxes then supply
@@ -480,7 +479,7 @@ Public Class FrmPreset
             If Me.tsbtnItalic.CheckState = CheckState.Checked Then
                 style = style Or FontStyle.Italic
             Else
-                style = style Xor FontStyle.Italic
+                style = style And Not FontStyle.Italic
             End If
 
             If Not IsNothing(rtfPresetMsg.SelectionFont) Then
@@ -554,7 +553,7 @@ Public Class FrmPreset
 
     Private Sub btnEmoticon_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEmoticon.Click
         If btnEmoticon.CheckState = CheckState.Checked Then
-            Dim p As Point = Me.PointToScreen(New Point(btnEmoticon.Bounds.Left, btnEmoticon.Bounds.Left + btnEmoticon.Bounds.Bottom))
+            Dim p As Point = TsFormat.PointToScreen(New Point(btnEmoticon.Bounds.Left, btnEmoticon.Bounds.Bottom))
             ilp.Show(p.X, p.Y)
         End If
     End Sub
@@ -594,15 +593,16 @@ Public Class FrmPreset
             ' toolbar as it was.
             tsbtnBold.Checked = rtfPresetMsg.SelectionFont.Bold
             tsbtnItalic.Checked = rtfPresetMsg.SelectionFont.Italic
+            style = rtfPresetMsg.SelectionFont.Style
 
             ' Sizes are compared as rounded text, for example 11.25 gives "11".
             Dim i As Integer = tscboSize.Items.IndexOf(Math.Round(rtfPresetMsg.SelectionFont.Size).ToString())
             ' Changing SelectedIndex raises tscboSize_SelectedIndexChanged, which reapplies the
             ' size to the selection.
-            If i > 0 Then tscboSize.SelectedIndex = i
+            If i >= 0 Then tscboSize.SelectedIndex = i
 
             i = tscboFont.Items.IndexOf(rtfPresetMsg.SelectionFont.FontFamily.Name)
-            If i > 0 Then tscboFont.SelectedIndex = i
+            If i >= 0 Then tscboFont.SelectedIndex = i
         Catch ex As Exception
         End Try
     End Sub

@@ -16,7 +16,7 @@ Public Class Invite
         'call fillMessengerList fuction
         FillMessengerList()
         'Generate UniqueId
-        _LocUniqueId = Format(Date.Now, "ddMMyyyyhhmmss")
+        _LocUniqueId = Format(Date.Now, "ddMMyyyyHHmmss")
         bNewWidnow = True
         ' Add any initialization after the InitializeComponent() call.
     End Sub
@@ -29,7 +29,7 @@ Public Class Invite
         'call fillMessengerList fuction
         FillMessengerList()
         'Generate UniqueId
-        _LocUniqueId = Format(Date.Now, "ddMMyyyyhhmmss")
+        _LocUniqueId = Format(Date.Now, "ddMMyyyyHHmmss")
 
         'add specified contact in the list
         If lvConnected.Items.ContainsKey(RemoteMachine) Then

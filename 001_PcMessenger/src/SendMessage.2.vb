@@ -48,7 +48,9 @@ Partial Public Class SendMessage
                         Call StartMessageSend(tscboUsers.ComboBox.Text, tscboUsers.ComboBox.SelectedValue)
                         bSend = True
                     Catch ex As Exception
+                        ' The window stays open with the message, as after a failed group send.
                         ShowError(ex.Message, MsgBoxStyle.Critical)
+                        Exit Sub
                     End Try
 
                 End If
@@ -292,11 +294,12 @@ Partial Public Class SendMessage
             Dim result As DialogResult = ofd.ShowDialog()
             If result = Windows.Forms.DialogResult.OK Then
                 _sPath = ofd.FileName
-                ' Each chosen path is appended with a leading "|".
-                _DAtteched = _DAtteched & "|" & _sPath
                 _sFilename = _sPath.Substring(_sPath.LastIndexOf("\") + 1)
-                _bAttachment = True
-                Me.ShowAttachment(_sPath)
+                ' Each attached path is appended with a leading "|".
+                If Me.ShowAttachment(_sPath) Then
+                    _DAtteched = _DAtteched & "|" & _sPath
+                    _bAttachment = True
+                End If
             Else
                 Exit Sub
             End If
@@ -323,15 +326,14 @@ Partial Public Class SendMessage
                 Dim itmNew As ListViewItem
 
                 sFileName = sFullFile.Substring(sFullFile.LastIndexOfAny("\/".ToCharArray) + 1)
-                ' A file name with no dot makes the Substring below throw. The empty catch then
-                ' returns False, and nothing is attached.
-                sExtension = sFullFile.Substring(sFullFile.LastIndexOf(".") + 1)
-                sName = sFileName.Substring(0, sFileName.LastIndexOf("."))
+                ' A file name with no dot has an empty extension.
+                sExtension = IO.Path.GetExtension(sFileName).TrimStart("."c)
+                sName = IO.Path.GetFileNameWithoutExtension(sFileName)
 
                 ' A minute-and-second suffix is added to the name. For example, report.pdf chosen
                 ' at 14:05:32 becomes report_0532.pdf. The duplicate check below therefore only
                 ' matches the same file picked again within the same mmss.
-                sFileName = sName & "_" & Now.ToString("mmss") & "." & sExtension
+                sFileName = sName & "_" & Now.ToString("mmss") & IO.Path.GetExtension(sFileName)
 
                 If lvAttachment.Items.ContainsKey(sFileName) = True Then
                     MsgBox(sFileName & "  File name is already attached.", MsgBoxStyle.Information, "File Attachment")
@@ -525,7 +527,7 @@ Partial Public Class SendMessage
                         Dim sVal As String = ""
                         sVal = Me.tscboUsers.ComboBox.SelectedValue
                         Call FillUserDropDown()
-                        If sVal.Length = 0 Then
+                        If Len(sVal) = 0 Then
                             tscboUsers.ComboBox.SelectedIndex = -1
                         Else
                             Me.tscboUsers.ComboBox.SelectedValue = sVal
@@ -567,7 +569,7 @@ Partial Public Class SendMessage
                     Dim sVal As String = ""
                     sVal = Me.tscboUsers.ComboBox.SelectedValue
                     Call FillUserDropDown()
-                    If sVal.Length = 0 Then
+                    If Len(sVal) = 0 Then
                         tscboUsers.ComboBox.SelectedIndex = -1
                     Else
                         Me.tscboUsers.ComboBox.SelectedValue = sVal

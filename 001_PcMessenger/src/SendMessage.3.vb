@@ -46,8 +46,7 @@ Partial Public Class SendMessage
     Private Sub tsbtnColor_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbtnColor.Click
         Dim MyDialog As New ColorDialog()
         blnFlag = True
-        MyDialog.ShowDialog()
-        txtMessages.SelectionColor = MyDialog.Color
+        If MyDialog.ShowDialog() = DialogResult.OK Then txtMessages.SelectionColor = MyDialog.Color
         txtMessages.Focus()
         MyDialog.Dispose()
     End Sub
@@ -57,11 +56,11 @@ Partial Public Class SendMessage
     Private Sub tsbtnBold_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbtnBold.Click
         Try
             If tsbtnBold.CheckState = CheckState.Checked Then
-                ' Or sets the bit. Xor below clears Bold only while style still holds it, so style
-                ' must stay in step with the button.
+                ' Or sets the bit and And Not below clears it. style follows the selection's font,
+                ' so the other flags the selection has are kept.
                 style = style Or FontStyle.Bold
             Else
-                style = style Xor FontStyle.Bold
+                style = style And Not FontStyle.Bold
             End If
             If Not IsNothing(txtMessages.SelectionFont) Then
                 ' The whole selection gets the tracked style, which replaces any other bold or
@@ -83,7 +82,7 @@ Partial Public Class SendMessage
             If tsbtnItalic.CheckState = CheckState.Checked Then
                 style = style Or FontStyle.Italic
             Else
-                style = style Xor FontStyle.Italic
+                style = style And Not FontStyle.Italic
             End If
 
             If Not IsNothing(txtMessages.SelectionFont) Then
@@ -305,16 +304,16 @@ Partial Public Class SendMessage
             'Check if Buttons are enabled/disabled after font style change
             tsbtnBold.Checked = txtMessages.SelectionFont.Bold
             tsbtnItalic.Checked = txtMessages.SelectionFont.Italic
+            style = txtMessages.SelectionFont.Style
             ' Sizes are rounded before lookup, so 10.5 and 11.5 look for "10" and "12". Setting
             ' SelectedIndex raises the size handler, which rewrites SelectionFont.
             iIndex = tscboSize.Items.IndexOf(Math.Round(txtMessages.SelectionFont.Size).ToString)
-            ' Only an index above 0 moves the combo, so a value missing from the list (-1) leaves
-            ' the shown size unchanged.
-            If iIndex > 0 Then
+            ' A value missing from the list (-1) leaves the shown size unchanged.
+            If iIndex >= 0 Then
                 tscboSize.SelectedIndex = iIndex
             End If
             iIndex = tscboFont.Items.IndexOf(txtMessages.SelectionFont.FontFamily.Name)
-            If iIndex > 0 Then
+            If iIndex >= 0 Then
                 tscboFont.SelectedIndex = iIndex
             End If
         Catch ex As Exception
@@ -473,6 +472,7 @@ Partial Public Class SendMessage
                 MessageBox.Show("The data format that you attempted to paste is not supported by this control.")
             End If
             Clipboard.Clear()
+            objFile.Dispose()
             txtMessages.Focus()
         End If
         MyDialog.Dispose()
@@ -498,33 +498,38 @@ Partial Public Class SendMessage
 #Region " Drag Drop Events "
     Private Sub txtMessages_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtMessages.DragDrop
         Dim i As String
-        If Not IsNothing(e.Data.GetData(DataFormats.FileDrop)) Then
-            ' Every dropped file is loaded as a bitmap, so a file that is not an image throws on
-            ' FromFile.
-            For Each i In e.Data.GetData(DataFormats.FileDrop)
-                e.Effect = DragDropEffects.None
-                Dim objOldFile As String = i
-                Dim objFile As Bitmap = CType(Bitmap.FromFile(objOldFile), Bitmap)
-                Clipboard.SetImage(objFile)
-                If Clipboard.ContainsImage Then
-                    Dim dfImage As DataFormats.Format = DataFormats.GetFormat(DataFormats.Bitmap)
-                    If txtMessages.CanPaste(dfImage) Then
-                        txtMessages.Paste(dfImage)
-                    Else
-                        MessageBox.Show("The data format that you attempted to paste is not supported by this control.")
+        Try
+            If Not IsNothing(e.Data.GetData(DataFormats.FileDrop)) Then
+                ' Every dropped file is loaded as a bitmap, so a file that is not an image throws on
+                ' FromFile, and the error is shown.
+                For Each i In e.Data.GetData(DataFormats.FileDrop)
+                    e.Effect = DragDropEffects.None
+                    Dim objOldFile As String = i
+                    Dim objFile As Bitmap = CType(Bitmap.FromFile(objOldFile), Bitmap)
+                    Clipboard.SetImage(objFile)
+                    If Clipboard.ContainsImage Then
+                        Dim dfImage As DataFormats.Format = DataFormats.GetFormat(DataFormats.Bitmap)
+                        If txtMessages.CanPaste(dfImage) Then
+                            txtMessages.Paste(dfImage)
+                        Else
+                            MessageBox.Show("The data format that you attempted to paste is not supported by this control.")
+                        End If
                     End If
-                End If
-                Clipboard.Clear()
-            Next
-        End If
+                    Clipboard.Clear()
+                    objFile.Dispose()
+                Next
+            End If
 
-        ' Dropped text also goes in through the clipboard, which replaces what the user had
-        ' copied.
-        If Not IsNothing(e.Data.GetData(DataFormats.Text)) Then
-            Clipboard.SetText(e.Data.GetData(DataFormats.Text))
-            txtMessages.Paste()
-        End If
-        txtMessages.Focus()
+            ' Dropped text also goes in through the clipboard, which replaces what the user had
+            ' copied.
+            If Not IsNothing(e.Data.GetData(DataFormats.Text)) Then
+                Clipboard.SetText(e.Data.GetData(DataFormats.Text))
+                txtMessages.Paste()
+            End If
+            txtMessages.Focus()
+        Catch ex As Exception
+            ShowError(ex.Message, MsgBoxStyle.Critical)
+        End Try
     End Sub
 
     Private Sub txtMessages_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtMessages.DragEnter

@@ -48,7 +48,7 @@ Partial Public Class SendMessage
 
         ' Add any initialization after the InitializeComponent() call.
         Me.Tag = "RMSG"
-        txtMessages.Font = New Font(Udp.sFontName, CSng(Udp.sFontSize))
+        txtMessages.Font = New Font(Udp.sFontName, CSng(IIf(Udp.sFontSize.Length <> 0, Udp.sFontSize, 9)))
         txtMessages.DeselectAll()
         ' The replacement only prefixes lines after a paragraph break, so the first quoted line
         ' gets its "> " here.
@@ -71,7 +71,7 @@ Partial Public Class SendMessage
         ' typed below keeps the normal formatting.
         txtMessages.SelectAll()
         txtMessages.SelectionColor = Color.Green
-        txtMessages.SelectionFont = New Font(New FontFamily(Udp.sFontName), Convert.ToSingle(Udp.sFontSize), FontStyle.Regular)
+        txtMessages.SelectionFont = New Font(New FontFamily(Udp.sFontName), Convert.ToSingle(IIf(Udp.sFontSize.Length <> 0, Udp.sFontSize, 9)), FontStyle.Regular)
         txtMessages.ScrollToCaret()
         txtMessages.DeselectAll()
         txtMessages.SelectionStart = txtMessages.TextLength + 1
@@ -84,7 +84,7 @@ Partial Public Class SendMessage
 
     Private Sub SendMessage_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' Any exception in Load is swallowed, so a failure skips every later step with no message.
+        ' Any exception in Load is shown, and skips every later step.
         Try
 
             AddHandler Udp.UserLogIn, AddressOf UserLogIn
@@ -103,9 +103,9 @@ Partial Public Class SendMessage
             Next
 
             ' Replies are skipped because their constructor already set the font and formatted the
-            ' quote.
+            ' quote. An empty size stands for the default 9, as below.
             If Me.Tag.ToString <> "RMSG" Then
-                txtMessages.Font = New Font(Udp.sFontName, Single.Parse(Udp.sFontSize))
+                txtMessages.Font = New Font(Udp.sFontName, CSng(IIf(Udp.sFontSize.Length <> 0, Udp.sFontSize, 9)))
             End If
 
             'Selecting the default values for font and size as of first time.
@@ -286,15 +286,15 @@ SpellEnd:
             End If
 
         Catch ex As Exception
-
+            ShowError(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
     Private Sub SendMessage_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
         Try
-            If e.CloseReason <> CloseReason.None Or e.CloseReason <> CloseReason.WindowsShutDown Then
-                If Location.X > 0 And Location.Y Then
+            If e.CloseReason <> CloseReason.None And e.CloseReason <> CloseReason.WindowsShutDown Then
+                If Location.X > 0 And Location.Y > 0 Then
                     XMLWriter.WriteToScreenSettings(Udp._LocalUser, Location.X, Location.Y, ClientSize.Width, ClientSize.Height, 0, "MChat")
                 End If
                 If Not IsNothing(Me.ofrm) Then ofrm.Close()

@@ -74,8 +74,8 @@ Module Udp
             If IsNothing(sender) = False Then
                 If sender.Connected = True Then
                     sender.Shutdown(SocketShutdown.Both)
-                    sender.Close()
                 End If
+                sender.Close()
                 sender = Nothing
             End If
             RemoteEndPoint = Nothing
@@ -147,7 +147,7 @@ Module Udp
         Dim sentData As [Byte]()
         Dim groupEP As IPEndPoint
         Try
-            _bErrorCheck = _blnShowNoNwflag
+            _bErrorCheck = _bErrorCheck And _blnShowNoNwflag
             If _sHost = "" Then
                 groupEP = New IPEndPoint(_addrMultiCastAddr, _iPort)
             Else
@@ -167,7 +167,7 @@ Module Udp
                 If ex.ErrorCode <> 10065 Then
                     If ex.ErrorCode = 10040 Then
                         ShowError("A message sent was of larger size. Please try again with a shorter message.", MsgBoxStyle.Critical)
-                    ElseIf ex.ErrorCode = 10004 Then
+                    ElseIf ex.ErrorCode = 10050 Then
                         ShowError("Network not available. Please check, Network/Firewall settings.", MsgBoxStyle.Critical)
                         _blnShowNoNwflag = False
                     Else
@@ -194,7 +194,7 @@ Module Udp
             _oUDPClient.Send(sentData, sentData.Length, groupEP)
             groupEP = Nothing
         Catch ex As SocketException
-            If ex.ErrorCode = 10004 Then
+            If ex.ErrorCode = 10050 Then
                 Throw New Exception("Network not available. Please check, Network/Firewall settings.")
             Else
                 Throw New Exception(ex.Message)

@@ -22,9 +22,11 @@ Module UploadFile
         sFileName = data(1)
         sRemoteuser = data(2)
         sPath = data(3)
+        Dim sender As Socket = Nothing
+        Dim sourceStream As FileStream = Nothing
         Try
             Dim RemoteEndPoint As IPEndPoint = New IPEndPoint(System.Net.IPAddress.Parse(sRemoteHost), 19064)
-            Dim sender As Socket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+            sender = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
             sender.SendBufferSize = 131072
             sender.Blocking = True
             Dim SendTCPHeader As String
@@ -36,7 +38,7 @@ Module UploadFile
             sender.Send(msgHeader, 0, msgHeader.Length, SocketFlags.None)
             System.Threading.Thread.Sleep(3000)
             Dim fileBuffer As Byte() = New Byte(131072) {}
-            Dim sourceStream As FileStream = New FileStream(sFileName, FileMode.Open, FileAccess.Read, FileShare.Read, 1024, FileOptions.None)
+            sourceStream = New FileStream(sFileName, FileMode.Open, FileAccess.Read, FileShare.Read, 1024, FileOptions.None)
             iRead = sourceStream.Read(fileBuffer, 0, 131072)
             Do While iRead > 0
                 sender.Send(fileBuffer, 0, iRead, SocketFlags.None)
@@ -56,15 +58,20 @@ Module UploadFile
             End If
         Catch ex As Exception
             Throw New Exception(ex.Message)
+        Finally
+            ' Both are Nothing after a whole transfer; a failed one still holds them.
+            If Not IsNothing(sourceStream) Then sourceStream.Close()
+            If Not IsNothing(sender) Then sender.Close()
         End Try
     End Sub
 
     Public Sub SendTCPMessage(ByVal _sdata As String, ByVal _sRemoteMachine As String, ByVal _sRemoteUser As String)
         Dim RemoteEndPoint As IPEndPoint
         Dim Message() As Byte = New Byte(131072) {}
+        Dim sender As Socket = Nothing
         Try
             RemoteEndPoint = New IPEndPoint(System.Net.IPAddress.Parse(_sRemoteMachine), 19001)
-            Dim sender As Socket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+            sender = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
             sender.SendBufferSize = 131072
             sender.Blocking = True
             ' Send the message
@@ -74,7 +81,7 @@ Module UploadFile
             Dim iRead As Long
             blnGC = False
             _sdata = _sdata & Udp.SPL & sTcpRTFSnd
-            Dim msgtobesend As New System.IO.MemoryStream(System.Text.Encoding.ASCII.GetBytes(_sdata))
+            Dim msgtobesend As New System.IO.MemoryStream(System.Text.Encoding.UTF8.GetBytes(_sdata))
             sTcpRTFSnd = ""
             sTcpRTFSnd = Nothing
             _sdata = ""
@@ -104,6 +111,7 @@ Module UploadFile
         Catch ex As Exception
             Throw New Exception(ex.Message)
         Finally
+            If Not IsNothing(sender) Then sender.Close()
             If blnGC = False Then GC.Collect()
         End Try
     End Sub
@@ -140,7 +148,7 @@ Module UploadFile
                 ' Udp.IsUserConnect connects and closes without sending anything.
                 If msgReceived.Length > 0 Then
                     ' Fields: machine, user, time, attachments, type, plain text, RTF.
-                    Dim datarray As String() = Split(Encoding.ASCII.GetString(msgReceived.ToArray()), Udp.SPL, 7)
+                    Dim datarray As String() = Split(Encoding.UTF8.GetString(msgReceived.ToArray()), Udp.SPL, 7)
                     If datarray.Length = 7 Then
                         Dim xDoc As String
                         xDoc = XMLWriter.SaveMessageRTF(datarray(6), True)

@@ -319,12 +319,13 @@ Module XMLWriter
         Catch ex As Exception
             Dim i As Integer
             i = 0
-            ' Each retry waits 8 seconds on the calling thread. After 25 failed tries, about 200
-            ' seconds, the row is rejected and a message is shown.
+            ' Each retry waits 8 seconds on the calling thread and writes the file again. After 25
+            ' failed tries, about 200 seconds, the row is rejected and a message is shown.
             Do
                 Try
                     Thread.Sleep(8000)
                     oTable.AcceptChanges()
+                    dsMessage.WriteXml(MMESSAGE)
                     Exit Do
                 Catch exa As Exception
                     i = i + 1
@@ -645,7 +646,7 @@ Module XMLWriter
         ' Load images from smiley folder.
         For Each Filename As String In Directory.GetFiles(_StartupPath & "\smiley")
             Dim oInfo As New FileInfo(Filename)
-            If ".GIF|.JPG|.BMP|.ICO|.PNG|.TIF|.JPEG".IndexOf(oInfo.Extension.ToUpper) <> -1 AndAlso oInfo.Length <= 5000 Then
+            If Array.IndexOf(".GIF|.JPG|.BMP|.ICO|.PNG|.TIF|.JPEG".Split("|"c), oInfo.Extension.ToUpper) <> -1 AndAlso oInfo.Length <= 5000 Then
                 imageList.Images.Add(New Bitmap(IO.Path.GetFullPath(Filename), True))
             End If
             ' count includes every file in the folder, skipped ones too, so it can exceed

@@ -372,7 +372,7 @@ Public Class frmOptions
                 End If
             End If
         Catch ex As Exception
-
+            ShowError(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -676,7 +676,7 @@ Public Class frmOptions
     Private Sub frmOptions_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Move
         If Not ofrm Is Nothing Then
             If tabSettings.SelectedIndex = 3 Then
-                ofrm.Bounds = New Rectangle(Me.Location.X + TabPage4.Bounds.Left + 43, Me.Location.Y + TabPage4.Bounds.Y + 22, ofrm.Width, ofrm.Height)
+                ofrm.Bounds = New Rectangle(Me.Location.X + TabPage4.Bounds.Left + 53, Me.Location.Y + TabPage4.Bounds.Y + 27, ofrm.Width, ofrm.Height)
             End If
         End If
     End Sub

@@ -413,6 +413,7 @@ Partial Public Class frmPcMessenger
                 Exit Sub
             End If
         Catch ex As Exception
+            ShowError(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -545,7 +546,7 @@ Partial Public Class frmPcMessenger
             ' line.
             rtfTxt.SelectAll()
             rtfTxt.SelectionColor = Color.Green
-            rtfTxt.SelectionFont = New Font(New FontFamily(sFontName), System.Convert.ToSingle(sFontSize), FontStyle.Regular)
+            rtfTxt.SelectionFont = New Font(New FontFamily(sFontName), System.Convert.ToSingle(IIf(sFontSize.Length <> 0, sFontSize, 9)), FontStyle.Regular)
             rtfTxt.DeselectAll()
             rtfTxt.SelectionStart = rtfTxt.TextLength + 1
             rtfTxt.SelectedText = vbCrLf

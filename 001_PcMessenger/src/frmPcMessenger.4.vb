@@ -11,7 +11,8 @@ Partial Public Class frmPcMessenger
     'SHOW OR HIDE USER LIST ON MAIN FORM
     '******************************************************************************
     Private Sub ShowHideUserList(ByVal bVisible As Boolean)
-        Dim tool As New ToolTip()
+        ' One tooltip for the button, however often the list is shown or hidden.
+        Static tool As New ToolTip()
         Dim i As Integer
         'Show user list 
         If bVisible Then

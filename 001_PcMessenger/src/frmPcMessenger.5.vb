@@ -455,6 +455,7 @@ Private Sub rtfGrdMsg_KeyPress(ByVal sender As Object, ByVal e As System.Windows
 
             drMessage = Udp.dsMessage.Tables(0).Select("RMark='0' and MType='" & _sSentRec & "'")
             _iTotUnread = drMessage.Length
+            Dim icoOld As Icon = NotIconMessenger.Icon
             If _iTotUnread <= 0 Then
                 Me.Text = "PcMessenger" & " [" & CStr(iTot) & " Message(s), " & "0 unread] "
                 NotIconMessenger.Icon = New Icon(Application.StartupPath & "\icons\SIGNL.ICO")
@@ -485,6 +486,8 @@ Private Sub rtfGrdMsg_KeyPress(ByVal sender As Object, ByVal e As System.Windows
                         NotIconMessenger.Icon = New Icon(Application.StartupPath & "\icons\Star.ico")
                 End Select
             End If
+            ' The icon just replaced is released at once.
+            If Not IsNothing(icoOld) AndAlso Not icoOld Is NotIconMessenger.Icon Then icoOld.Dispose()
         End If
     End Sub
 

@@ -102,7 +102,10 @@ Partial Public Class frmPcMessenger
                 If (oSocketException.ErrorCode = "10048") Then
                     MsgBox("PcMessenger is already running. Only one instance of PcMessenger is allowed", MsgBoxStyle.Information)
                     Application.Exit()
+                    Return
                 Else
+                    ' The client bound before the join failed still holds its port.
+                    If Not IsNothing(Udp._oUDPClient) Then Udp._oUDPClient.Close()
                     Udp._iPort = 11000
                     ' Setting _sTempPort makes the fallback port the one saved to the network
                     ' settings on close.

@@ -27,8 +27,8 @@ Public Class frmSearch
     End Sub
 
     Private Sub btnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSearch.Click
-        BlankImage = New System.Drawing.Bitmap(Me.GetType(), "blank.bmp")
-        AttachImage = New System.Drawing.Bitmap(Me.GetType(), "attach.bmp")
+        If IsNothing(BlankImage) Then BlankImage = New System.Drawing.Bitmap(Me.GetType(), "blank.bmp")
+        If IsNothing(AttachImage) Then AttachImage = New System.Drawing.Bitmap(Me.GetType(), "attach.bmp")
         dgMessages.AutoGenerateColumns = False
         If Not IsNothing(dsXMlData) Then
             ReadAllMessage(dsXMlData)
@@ -123,7 +123,7 @@ Public Class frmSearch
                     If bColumnGenerated = False Then
                         If IsArchive = False Then
                             dsMessage.Tables(0).Columns.Add("DateTime", Type.GetType("System.DateTime"), "DateAndTime")
-                            dsMessage.Tables(0).Columns.Add("LocalUser", Type.GetType("System.String"), "'" & Udp._LocalUser & "'")
+                            dsMessage.Tables(0).Columns.Add("LocalUser", Type.GetType("System.String"), "'" & Replace(Udp._LocalUser, "'", "''") & "'")
                             dsMessage.Tables(0).Columns.Add("From", Type.GetType("System.String"), "IIF(MTYPE = 'R',USER,LocalUser)")
                             dsMessage.Tables(0).Columns.Add("To", Type.GetType("System.String"), "IIF(MTYPE = 'S',USER,LocalUser)")
                         Else

@@ -119,6 +119,14 @@ Public Class DialogTests
         Assert.Equal(0, Find("", "", "red fox", False, True))
         Assert.Equal(2, Find("", "", "fox", True, True, Date.Today))
         Assert.Equal(0, Find("", "", "fox", True, True, Date.Today.AddDays(-1)))
+        ' The local user's name is a plain value in Find's columns, an apostrophe too.
+        Dim sUser As String = Udp._LocalUser
+        Udp._LocalUser = "o'tester"
+        Try
+            Assert.Equal(1, Find("o'tester", "", "fox", False, True))
+        Finally
+            Udp._LocalUser = sUser
+        End Try
     End Sub
 
     <Fact>

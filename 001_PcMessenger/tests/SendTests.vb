@@ -176,6 +176,130 @@ Public Class SendTests
         Assert.Empty(Rows("S", text))
     End Sub
 
+    ' M3: a send to one user that fails says why and leaves the window open with the message.
+    <Fact>
+    Public Sub AFailedSendKeepsTheWindowAndTheMessage()
+        ' A host with no route from here: the check that it can be reached fails at once.
+        Messenger.SendUdp("LI", "10.77.9.50", "ghost", "ghost")
+        Assert.True(m.WaitFor(Function() m.Main.lvConnected.Items.ContainsKey("10.77.9.50")))
+        Dim text As String = "unsent " & Guid.NewGuid.ToString("N")
+        Dim f As SendMessage = Open(text)
+        Try
+            Assert.Equal({"ghost is not reachable."}, Said(Sub()
+                                                               f.tscboUsers.ComboBox.SelectedValue = "10.77.9.50"
+                                                               Handler(f, "tsbtnSend_Buttonclick")
+                                                           End Sub))
+            Assert.False(m.OnUI(Function() f.IsDisposed))
+            Assert.Equal(text, m.OnUI(Function() f.txtMessages.Text))
+        Finally
+            Close(f)
+            Messenger.SendUdp("LO", "10.77.9.50", "ghost", "ghost")
+        End Try
+        Assert.Empty(Rows("S", text))
+    End Sub
+
+    ' M3/M10: Bold or Italic clicked on selected text that has it takes it off, and keeps the
+    ' other style, in Send Message and in the preset editor.
+    <Fact>
+    Public Sub BoldAndItalicComeOffSelectedTextThatHasThem()
+        Dim f As SendMessage = Open("")
+        Dim styles As New List(Of Drawing.FontStyle)
+        Dim Toggle As Action(Of RichTextBox, ToolStripButton, ToolStripButton) =
+            Sub(box, bold, italic)
+                box.Text = "plain styled words"
+                box.Select(6, 12)
+                box.SelectionFont = New Drawing.Font(box.Font, Drawing.FontStyle.Bold Or Drawing.FontStyle.Italic)
+                ' A user then selects some of the styled words.
+                box.Select(0, 0)
+                box.Select(7, 11)
+                bold.PerformClick()
+                styles.Add(box.SelectionFont.Style)
+                italic.PerformClick()
+                styles.Add(box.SelectionFont.Style)
+            End Sub
+        Assert.Empty(Said(Sub()
+                              Toggle(f.txtMessages, f.tsbtnBold, f.tsbtnItalic)
+                              Dim p As New FrmPreset(m.Main)
+                              p.Show()
+                              Handler(p, "tsBtnAdd_Click")
+                              Toggle(p.rtfPresetMsg, p.tsbtnBold, p.tsbtnItalic)
+                              p.Close()
+                          End Sub))
+        Close(f)
+        Assert.Equal({Drawing.FontStyle.Italic, Drawing.FontStyle.Regular, Drawing.FontStyle.Italic, Drawing.FontStyle.Regular}, styles.ToArray())
+    End Sub
+
+    ' M3: Cancel in the colour dialog leaves the colour, and a dropped file that is no picture is
+    ' refused with a message.
+    <Fact>
+    Public Sub ColourCancelAndADroppedNonPictureLeaveTheMessageAsItWas()
+        Dim f As SendMessage = Open("red words")
+        Dim sFile As String = Path.GetTempFileName()
+        File.WriteAllText(sFile, "not a picture")
+        Dim t As Windows.Forms.Timer = m.OnUI(Function() New Windows.Forms.Timer With {.Interval = 200, .Enabled = True})
+        AddHandler t.Tick, Sub()
+                               For Each d As Form In Application.OpenForms
+                                   If d.GetType().Name = "DialogForm" AndAlso d.CancelButton IsNot Nothing Then d.CancelButton.PerformClick() : Return
+                               Next
+                           End Sub
+        Dim colour As Drawing.Color
+        Assert.Empty(Said(Sub()
+                              f.txtMessages.SelectAll()
+                              f.txtMessages.SelectionColor = Drawing.Color.Red
+                              Handler(f, "tsbtnColor_Click")
+                              t.Dispose()
+                              f.txtMessages.Select(1, 3)
+                              colour = f.txtMessages.SelectionColor
+                          End Sub))
+        Assert.Equal(Drawing.Color.Red.ToArgb(), colour.ToArgb())
+        Dim drop As New DataObject(DataFormats.FileDrop, New String() {sFile})
+        Assert.Single(Said(Sub() Messenger.CallPrivate(f, "txtMessages_DragDrop", f.txtMessages, New DragEventArgs(drop, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None))))
+        Assert.Equal("red words", m.OnUI(Function() f.txtMessages.Text))
+        Close(f)
+        File.Delete(sFile)
+    End Sub
+
+    ' M3/M10: an empty stored font size stands for 9, and a file in the smiley folder that is no
+    ' picture is passed over: Send Message and the preset window load whole, with no message.
+    <Fact>
+    Public Sub EmptyFontSizeAndAStrayFileInTheSmileysLeaveTheWindowsWhole()
+        Dim sSize As String = Udp.sFontSize
+        Dim sStray As String = XMLWriter._StartupPath & "\smiley\readme"
+        File.WriteAllText(sStray, "x")
+        Udp.sFontSize = ""
+        Try
+            Dim f As SendMessage = Open("")
+            Assert.Equal(9.0F, m.OnUI(Function() f.txtMessages.Font.Size))
+            Assert.True(m.OnUI(Function() f.tsbtnEmotion.Enabled And f.rdoUser.Checked))
+            Close(f)
+            Dim size As Single
+            Assert.Empty(Said(Sub()
+                                  Dim p As New FrmPreset(m.Main)
+                                  p.Show()
+                                  size = p.rtfPresetMsg.Font.Size
+                                  p.Close()
+                              End Sub))
+            Assert.Equal(9.0F, size)
+        Finally
+            Udp.sFontSize = sSize
+            File.Delete(sStray)
+        End Try
+    End Sub
+
+    ' M3/M4: a message stored while its file is held by another is written once the file is free.
+    <Fact>
+    Public Sub AMessageStoredWhileItsFileIsHeldIsWrittenLater()
+        Dim text As String = "held " & Guid.NewGuid.ToString("N")
+        Dim held As New FileStream(XMLWriter.MMESSAGE, FileMode.Open, FileAccess.Read, FileShare.None)
+        Dim release As New Threading.Timer(Sub(o) held.Dispose(), Nothing, 2000, Threading.Timeout.Infinite)
+        m.OnUI(Function()
+                   XMLWriter.WriteMessage(Messenger.UserName, Udp._LocalMachine, "", text, "", "", False, "S")
+                   Return True
+               End Function)
+        release.Dispose()
+        Assert.Contains(text, File.ReadAllText(XMLWriter.MMESSAGE))
+    End Sub
+
     ' M9: the spell check shows each misspelled word in frmSpellChecker; Change puts in its suggestion.
     <Fact>
     Public Sub SpellCheckChangesAMisspelledWord()
@@ -307,6 +431,9 @@ Public Class SendTests
                               p.dgPreset.CurrentCell = PresetCell(p, text)
                               Handler(p, "tsBtnEdit_Click")
                               p.rtfPresetMsg.Text = edited
+                              ' Keys typed into the editor stay text: = and Insert start no other mode.
+                              Messenger.CallPrivate(p, "FrmPreset_KeyUp", p, New KeyEventArgs(Keys.Oemplus))
+                              Messenger.CallPrivate(p, "FrmPreset_KeyUp", p, New KeyEventArgs(Keys.Insert))
                               Handler(p, "cmdSave_Click")
                           End Sub))
         Dim xml As String = File.ReadAllText(XMLWriter._CUserPath & "\XML\Settings\Preset.xml")

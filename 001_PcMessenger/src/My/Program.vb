@@ -18,9 +18,9 @@ Partial Friend Class MyApplication
 
         Dim splash As frmSplash = CType(My.Application.SplashScreen, frmSplash)
         ' Startup runs before the main form exists, so this keeps the splash visible for six
-        ' seconds.
+        ' seconds. The splash runs on a thread of its own and is closed there.
         Thread.Sleep(6000)
-        splash.Close()
+        splash.Invoke(New MethodInvoker(AddressOf splash.Close))
 
         ' Any start argument, whatever its value, marks an automatic launch.
         If e.CommandLine.Count Then
