@@ -84,7 +84,7 @@ Public Class FrmPreset
                 tscboSize.SelectedItem = 9
             End If
 
-            rtfPresetMsg.Font = New Font(Udp.sFontName, CSng(IIf(Udp.sFontSize.Length <> 0, Udp.sFontSize, 9)))
+            rtfPresetMsg.Font = New Font(Udp.sFontName, Udp.GetFontSize())
 
             dgPreset.Focus()
 
@@ -210,7 +210,7 @@ Public Class FrmPreset
 
                             rtfMsgs.SelectAll()
                             rtfMsgs.SelectionColor = Color.Green
-                            rtfMsgs.SelectionFont = New Font(New FontFamily(Udp.sFontName), System.Convert.ToSingle(IIf(Udp.sFontSize.Length <> 0, Udp.sFontSize, 9)), FontStyle.Regular)
+                            rtfMsgs.SelectionFont = New Font(New FontFamily(Udp.sFontName), Udp.GetFontSize(), FontStyle.Regular)
                             rtfMsgs.DeselectAll()
 
                             ' The preset's RTF is added on a new line below the green quoted

@@ -48,7 +48,7 @@ Partial Public Class SendMessage
 
         ' Add any initialization after the InitializeComponent() call.
         Me.Tag = "RMSG"
-        txtMessages.Font = New Font(Udp.sFontName, CSng(IIf(Udp.sFontSize.Length <> 0, Udp.sFontSize, 9)))
+        txtMessages.Font = New Font(Udp.sFontName, Udp.GetFontSize())
         txtMessages.DeselectAll()
         ' The replacement only prefixes lines after a paragraph break, so the first quoted line
         ' gets its "> " here.
@@ -71,7 +71,7 @@ Partial Public Class SendMessage
         ' typed below keeps the normal formatting.
         txtMessages.SelectAll()
         txtMessages.SelectionColor = Color.Green
-        txtMessages.SelectionFont = New Font(New FontFamily(Udp.sFontName), Convert.ToSingle(IIf(Udp.sFontSize.Length <> 0, Udp.sFontSize, 9)), FontStyle.Regular)
+        txtMessages.SelectionFont = New Font(New FontFamily(Udp.sFontName), Udp.GetFontSize(), FontStyle.Regular)
         txtMessages.ScrollToCaret()
         txtMessages.DeselectAll()
         txtMessages.SelectionStart = txtMessages.TextLength + 1
@@ -103,9 +103,9 @@ Partial Public Class SendMessage
             Next
 
             ' Replies are skipped because their constructor already set the font and formatted the
-            ' quote. An empty size stands for the default 9, as below.
+            ' quote.
             If Me.Tag.ToString <> "RMSG" Then
-                txtMessages.Font = New Font(Udp.sFontName, CSng(IIf(Udp.sFontSize.Length <> 0, Udp.sFontSize, 9)))
+                txtMessages.Font = New Font(Udp.sFontName, Udp.GetFontSize())
             End If
 
             'Selecting the default values for font and size as of first time.

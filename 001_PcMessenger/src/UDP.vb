@@ -46,6 +46,14 @@ Module Udp
     Private _sConversation As String
 
     ''' <summary>
+    ''' The message font size in points. An empty stored size stands for the default 9.
+    ''' </summary>
+    Public Function GetFontSize() As Single
+        If sFontSize.Length = 0 Then Return 9
+        Return CSng(sFontSize)
+    End Function
+
+    ''' <summary>
     ''' The row in the message table of draft number iDraft, counting the "D" rows from zero, or -1.
     ''' </summary>
     Public Function GetDraftRow(ByVal iDraft As Integer) As Integer

@@ -96,7 +96,7 @@ Partial Public Class frmPcMessenger
             End If
             If bRecMsgStyle Then
                 rtfGrdMsg.SelectAll()
-                rtfGrdMsg.SelectionFont = New Font(sFontName, CSng(IIf(sFontSize.Length <> 0, Val(sFontSize), 9)))
+                rtfGrdMsg.SelectionFont = New Font(sFontName, GetFontSize())
                 rtfGrdMsg.Select(0, 0)
             End If
             For Each sFile As String In dgMessages.Item("Attach", iRow).Value.ToString.Split(New Char() {"|"c}, StringSplitOptions.RemoveEmptyEntries)

@@ -546,7 +546,7 @@ Partial Public Class frmPcMessenger
             ' line.
             rtfTxt.SelectAll()
             rtfTxt.SelectionColor = Color.Green
-            rtfTxt.SelectionFont = New Font(New FontFamily(sFontName), System.Convert.ToSingle(IIf(sFontSize.Length <> 0, sFontSize, 9)), FontStyle.Regular)
+            rtfTxt.SelectionFont = New Font(New FontFamily(sFontName), GetFontSize(), FontStyle.Regular)
             rtfTxt.DeselectAll()
             rtfTxt.SelectionStart = rtfTxt.TextLength + 1
             rtfTxt.SelectedText = vbCrLf
