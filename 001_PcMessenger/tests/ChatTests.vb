@@ -5,6 +5,17 @@ Public Class ChatTests
 
     Public Sub New(ByVal m As Messenger)
         Me.m = m
+        ' Mono's X11 driver runs one hover timer for the whole process; a window on another thread
+        ' that the pointer enters or leaves stops it inside the list of the thread that started
+        ' it, while that thread may be reading the list. The pointer waits where no window opens.
+        Messenger.Xdo("mousemove 1279 899")
+    End Sub
+
+    ' Mono's X11 driver keeps one caret for the whole process, with no lock: a box that takes the
+    ' keyboard on one thread while a box on another thread gives it up can free the caret twice.
+    ' Before a window on another thread opens, window f's keyboard goes to a button of its own.
+    Private Shared Sub LeaveText(ByVal f As Form, ByVal button As String)
+        Messenger.OnThreadOf(f, Function() Messenger.Control(f, button).Focus())
     End Sub
 
     ' A message's text as another host's RichTextBox gives it.
@@ -75,6 +86,7 @@ Public Class ChatTests
         Dim key As String = "erin\10.77.9.5"
         Messenger.SendUdp("OM", "10.77.9.5", "erin", Rtf("mine"), "erin10.77.9.5|" & Udp._LocalUser & Udp._sLocalHost)
         Assert.True(Messenger.Poll(Function() Open(Of Chat)(key).Count = 1 AndAlso Conversation(Open(Of Chat)(key)(0)).Contains("erin : mine")))
+        LeaveText(Open(Of Chat)(key)(0), "btnSend")
         Messenger.SendUdp("OM", "10.77.9.5", "erin", Rtf("short"))
         Messenger.SendUdp("OM", "10.77.9.4", "fred", Rtf("other"), "fred10.77.9.4|" & Udp._LocalUser & Udp._sLocalHost)
         Assert.True(Messenger.Poll(Function() Open(Of Chat)("fred\10.77.9.4").Count = 1))
@@ -154,7 +166,19 @@ Public Class ChatTests
         Dim chat As Form = Open(Of Chat)(key)(0)
         chat.Invoke(New MethodInvoker(Sub() Messenger.CallPrivate(chat, "tsbtnConference_Click", Nothing, EventArgs.Empty)))
         Dim invite As Form = Open(Of Invite)()(0)
-        invite.Invoke(New MethodInvoker(Sub() Messenger.Click(invite, "btnInvite")))
+        LeaveText(invite, "btnInvite")
+        ' The main window's thread, which opens this host's own invitation, waits until the
+        ' conference started here has been shown and has left its text.
+        Dim shown As New Threading.ManualResetEvent(False)
+        m.Main.BeginInvoke(New MethodInvoker(Sub() shown.WaitOne(30000)))
+        Try
+            invite.Invoke(New MethodInvoker(Sub() Messenger.Click(invite, "btnInvite")))
+            Dim started As Func(Of List(Of Form)) = Function() Messenger.OnThreadOf(chat, Function() Application.OpenForms.OfType(Of Conference)().Cast(Of Form)().ToList())
+            Assert.True(Messenger.Poll(Function() started().Count = 1 AndAlso started()(0).IsHandleCreated))
+            LeaveText(started()(0), "btnSend")
+        Finally
+            shown.Set()
+        End Try
         ' This host's own invitation is closed unanswered; the conference it started stays.
         Dim invited As Func(Of Form, Boolean) = Function(f) Holds(f, "lblMessage")
         Assert.True(Messenger.Poll(Function() Open(Of Conference)().Count = 2 AndAlso Open(Of Conference)().Any(invited)))
