@@ -23,9 +23,10 @@ Public Class ChatTests
         Return "{\rtf1\ansi\deff0{\fonttbl{\f0\fnil Arial;}}\f0\fs16 " & text & "\par}"
     End Function
 
-    ' The open forms of type T; chat and conference windows run on threads of their own.
-    Private Function Open(Of T As Form)(Optional ByVal tag As String = Nothing) As List(Of Form)
-        Return m.OnUI(Function() Application.OpenForms.Cast(Of Form)().Where(Function(f) TypeOf f Is T AndAlso (tag Is Nothing OrElse CStr(f.Tag) = tag)).ToList())
+    ' The open forms of type T, read on the main window's thread or on that of window w; chat and
+    ' conference windows run on threads of their own.
+    Private Function Open(Of T As Form)(Optional ByVal tag As String = Nothing, Optional ByVal w As Form = Nothing) As List(Of Form)
+        Return Messenger.OnThreadOf(If(w, m.Main), Function() Application.OpenForms.Cast(Of Form)().Where(Function(f) TypeOf f Is T AndAlso (tag Is Nothing OrElse CStr(f.Tag) = tag)).ToList())
     End Function
 
     ' A window whose thread has no message loop left fails the test rather than holds it up, here,
@@ -173,9 +174,8 @@ Public Class ChatTests
         m.Main.BeginInvoke(New MethodInvoker(Sub() shown.WaitOne(30000)))
         Try
             invite.Invoke(New MethodInvoker(Sub() Messenger.Click(invite, "btnInvite")))
-            Dim started As Func(Of List(Of Form)) = Function() Messenger.OnThreadOf(chat, Function() Application.OpenForms.OfType(Of Conference)().Cast(Of Form)().ToList())
-            Assert.True(Messenger.Poll(Function() started().Count = 1 AndAlso started()(0).IsHandleCreated))
-            LeaveText(started()(0), "btnSend")
+            Assert.True(Messenger.Poll(Function() Open(Of Conference)(w:=chat).Count = 1 AndAlso Open(Of Conference)(w:=chat)(0).IsHandleCreated))
+            LeaveText(Open(Of Conference)(w:=chat)(0), "btnSend")
         Finally
             shown.Set()
         End Try
