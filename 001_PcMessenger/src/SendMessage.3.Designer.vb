@@ -1,4 +1,0 @@
-Partial Class SendMessage
-    Inherits System.Windows.Forms.Form
-
-End Class
