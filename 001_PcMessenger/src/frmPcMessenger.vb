@@ -2,7 +2,6 @@ Imports System.Threading
 Imports System.Net.Sockets
 Imports System.Net.NetworkInformation
 Imports eWebSDKLib
-Imports RichTextBoxPrintCtrl
 Imports System.Drawing.Printing
 Imports System.IO
 Imports Microsoft.VisualBasic

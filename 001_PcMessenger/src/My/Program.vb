@@ -2,7 +2,6 @@
 Imports System
 Imports Microsoft.Win32
 Imports System.Threading
-Imports WHQLResource.Print
 #End Region
 
 Namespace My
