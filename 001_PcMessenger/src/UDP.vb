@@ -17,7 +17,7 @@ Module Udp
     Public _sLoginMessage As String
     Public _sLogoutMessage As String
     Public _strDcDict As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments
-    Public _bFlag As Boolean = True
+    Public _bListening As Boolean = True
     Public SPL As String = "$!+:"
     Public dsMessage As New DataSet
     Public _bLicenseUser As Boolean
@@ -96,7 +96,7 @@ Module Udp
         Try
             localEndPoint = New IPEndPoint(IPAddress.Any, _iPort)
             oEncoding = Encoding.Unicode
-            Do While _bFlag = True
+            Do While _bListening = True
                 If IsNothing(_oUDPClient) = False Then
                     Dim bytReceived As Byte()
                     Try
@@ -137,9 +137,9 @@ Module Udp
                         Case "OC"
                             RaiseEvent CloseConference(UCase(datarray(1)), datarray(2), datarray(3))
                         Case "RM"
-                            Dim xDoc As String
-                            xDoc = XMLWriter.SaveMessageRTF(datarray(4), True)
-                            RaiseEvent ReplyMessageReceived(UCase(datarray(1)), datarray(2), datarray(3), xDoc, datarray(5), datarray(6), datarray(7))
+                            Dim sRtfFile As String
+                            sRtfFile = XMLWriter.SaveMessageRTF(datarray(4), True)
+                            RaiseEvent ReplyMessageReceived(UCase(datarray(1)), datarray(2), datarray(3), sRtfFile, datarray(5), datarray(6), datarray(7))
                     End Select
                 End If
             Loop
@@ -165,17 +165,16 @@ Module Udp
                 End If
                 groupEP = New IPEndPoint(System.Net.IPAddress.Parse(_sHost), _iPort)
             End If
-            Dim oEncoding As Encoding = Encoding.Unicode
-            sentData = oEncoding.GetBytes(_sMessage.ToCharArray())
+            sentData = Encoding.Unicode.GetBytes(_sMessage.ToCharArray())
             _oUDPClient.Send(sentData, sentData.Length, groupEP)
             groupEP = Nothing
         Catch ex As ThreadAbortException
         Catch ex As SocketException
             If _bErrorCheck Then
-                If ex.ErrorCode <> 10065 Then
-                    If ex.ErrorCode = 10040 Then
+                If ex.ErrorCode <> SocketError.HostUnreachable Then
+                    If ex.ErrorCode = SocketError.MessageSize Then
                         ShowError("A message sent was of larger size. Please try again with a shorter message.", MsgBoxStyle.Critical)
-                    ElseIf ex.ErrorCode = 10050 Then
+                    ElseIf ex.ErrorCode = SocketError.NetworkDown Then
                         ShowError("Network not available. Please check, Network/Firewall settings.", MsgBoxStyle.Critical)
                         _blnShowNoNwflag = False
                     Else
@@ -197,12 +196,11 @@ Module Udp
                 Throw New Exception(_sUserName & " is not reachable.")
             End If
             groupEP = New IPEndPoint(System.Net.IPAddress.Parse(_sHost), _iPort)
-            Dim oEncoding As Encoding = Encoding.Unicode
-            sentData = oEncoding.GetBytes(_sMessage.ToCharArray())
+            sentData = Encoding.Unicode.GetBytes(_sMessage.ToCharArray())
             _oUDPClient.Send(sentData, sentData.Length, groupEP)
             groupEP = Nothing
         Catch ex As SocketException
-            If ex.ErrorCode = 10050 Then
+            If ex.ErrorCode = SocketError.NetworkDown Then
                 Throw New Exception("Network not available. Please check, Network/Firewall settings.")
             Else
                 Throw New Exception(ex.Message)
@@ -215,15 +213,13 @@ Module Udp
 
     Public Function GetIPBYHost(ByVal _sHost As String) As String
         Try
-            Dim strLocalHost As String = ""
             Dim IP As IPAddress
             Dim ListOfIPAddress() As System.Net.IPAddress
             ListOfIPAddress = System.Net.Dns.GetHostAddresses(_sHost)
             If ListOfIPAddress.Length > 0 Then
                 For Each IP In ListOfIPAddress
                     If IP.AddressFamily = Sockets.AddressFamily.InterNetwork Then
-                        strLocalHost = IP.ToString()
-                        Return strLocalHost
+                        Return IP.ToString()
                     End If
                 Next
             End If

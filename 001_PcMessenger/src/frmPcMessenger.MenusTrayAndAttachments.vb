@@ -223,9 +223,7 @@ Private Sub rtfGrdMsg_KeyPress(ByVal sender As Object, ByVal e As System.Windows
 
     Private Sub FileContextMenu_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles FileContextMenu.ItemClicked
         Dim sSelectedMnuItem As String
-        Dim sText As String
-        sText = e.ClickedItem.Text
-        sSelectedMnuItem = UCase(sText)
+        sSelectedMnuItem = UCase(e.ClickedItem.Text)
 
         Select Case sSelectedMnuItem
 
@@ -442,7 +440,6 @@ Private Sub rtfGrdMsg_KeyPress(ByVal sender As Object, ByVal e As System.Windows
 
     Private Sub ShowUnReadMessage(ByVal intCurRow As Integer, Optional ByVal bMarkRead As Boolean = True)
         Dim iTot As Integer
-        Dim drMessage() As DataRow
         iTot = dgMessages.Rows.Count
 
         If iTot > 0 Then
@@ -453,8 +450,7 @@ Private Sub rtfGrdMsg_KeyPress(ByVal sender As Object, ByVal e As System.Windows
             End If
             ' Count Unread message 
 
-            drMessage = Udp.dsMessage.Tables(0).Select("RMark='0' and MType='" & _sSentRec & "'")
-            _iTotUnread = drMessage.Length
+            _iTotUnread = Udp.dsMessage.Tables(0).Select("RMark='0' and MType='" & _sSentRec & "'").Length
             Dim icoOld As Icon = NotIconMessenger.Icon
             If _iTotUnread <= 0 Then
                 Me.Text = "PcMessenger" & " [" & CStr(iTot) & " Message(s), " & "0 unread] "

@@ -41,7 +41,7 @@ Partial Public Class frmPcMessenger
     'LISTVIEW DOUBLE CLICK
     '************************************************************************
     Private Sub lvConnected_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvConnected.DoubleClick
-        Dim UserName, sHost As String
+        Dim sHost, sUser As String
         Dim sKey As String
         Dim tempForm As Form
         Try
@@ -50,17 +50,17 @@ Partial Public Class frmPcMessenger
                 If lvConnected.Items.Count > 0 Then
                     If lvConnected.SelectedItems.Count = 1 Then
                         'Get the selected user
-                        sHost = Trim(lvConnected.SelectedItems(0).Text)
-                        UserName = Trim(lvConnected.SelectedItems(0).Name)
-                        sHost = GetUser(sHost)
-                        sKey = sHost & "\" & UserName
+                        sUser = Trim(lvConnected.SelectedItems(0).Text)
+                        sHost = Trim(lvConnected.SelectedItems(0).Name)
+                        sUser = GetUser(sUser)
+                        sKey = sUser & "\" & sHost
                         'Add the user to the lstConnected listbox
                         If lstConnected.FindStringExact(sKey) = -1 Then
                             ' Text and value are both the key, so FindStringExact finds it on the
                             ' next double click.
                             lstConnected.Items.Add(New AddValue(sKey, sKey))
                             'Create log file for the user.
-                            LogUser(UserName, sHost, _LocalUser & _sLocalHost & "|" & sHost & UserName, "", False)
+                            LogUser(sHost, sUser, _LocalUser & _sLocalHost & "|" & sUser & sHost, "", False)
                         Else
                             'User already exist, make the present form active (in view)
                             Dim forms As FormCollection = Application.OpenForms
@@ -204,17 +204,17 @@ Partial Public Class frmPcMessenger
         'A U T O - R E P L Y (Auto-reply with quickmessage)
         If e.RowIndex = -1 Or _sSentRec = "D" Then Exit Sub
         Dim k As Integer
-        Dim sSender, UserName, sKey As String
+        Dim sSender, sHost, sKey As String
         Dim tempForm As Form
 
         Try
             If dgMessages.DataSource Is Nothing = False Then
                 If dgMessages.Rows.Count > 0 Then
                     sSender = Trim(CStr(dgMessages.CurrentRow.Cells(0).Value))
-                    UserName = Trim(CStr(dgMessages.CurrentRow.Cells(3).Value))
-                    ' Online users are keyed by the upper-case user name, so -1 means the user is
+                    sHost = Trim(CStr(dgMessages.CurrentRow.Cells(3).Value))
+                    ' Online users are keyed by the upper-case host name, so -1 means the user is
                     ' not in the list.
-                    k = lvConnected.Items.IndexOfKey(UserName.ToUpper)
+                    k = lvConnected.Items.IndexOfKey(sHost.ToUpper)
                     If k = -1 Then
                         MsgBox(sSender & " appears to be off line, message cannot be sent.", MsgBoxStyle.Information)
                         Exit Sub
@@ -228,11 +228,11 @@ Partial Public Class frmPcMessenger
                     End If
                     'Add the user to the lstConnected listbox
                     If bLog Then
-                        sKey = sSender & "\" & UserName
+                        sKey = sSender & "\" & sHost
                         If lstConnected.FindStringExact(sKey) = -1 Then
                             lstConnected.Items.Add(New AddValue(sKey, sKey))
                             'Create log file for the user.
-                            LogUser(UserName, sSender, _LocalUser & _sLocalHost & "|" & sSender & UserName, "", False)
+                            LogUser(sHost, sSender, _LocalUser & _sLocalHost & "|" & sSender & sHost, "", False)
                         Else
                             'User already exist, make the present form active (in view)
                             Dim forms As FormCollection = Application.OpenForms
@@ -260,13 +260,11 @@ Partial Public Class frmPcMessenger
         End Try
     End Sub
     Private Sub dgMessages_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgMessages.CellFormatting
-        Dim dt As DateTime
         Try
             If e.ColumnIndex = 2 Then
                 ' Stored times are shown in local time. A value CDate cannot convert raises an
                 ' information message instead of breaking the paint.
-                dt = CDate(e.Value).ToLocalTime
-                e.Value = dt
+                e.Value = CDate(e.Value).ToLocalTime
             End If
         Catch ex As Exception
             ShowError(ex.Message, MsgBoxStyle.Information)
@@ -317,7 +315,7 @@ Partial Public Class frmPcMessenger
             'Save to main DataGridView (dgMessages)
             If bComplete = True Then
                 'If there is no active user, get the first connected Received From user.
-                SetSettings(RemoteUser)
+                ApplyReceiveOptions(RemoteUser)
 
                 'Check for doubleclick here and also set the CurrentCell here to row 0
                 If dgMessages.Columns("User").HeaderText = "Sent To" And _bRestore = False Then
@@ -371,7 +369,7 @@ Partial Public Class frmPcMessenger
                 dgMessages.DataSource = dv
             End If
             'If there is no active user, get the first connected Received From user.
-            SetSettings(RemoteUser)
+            ApplyReceiveOptions(RemoteUser)
 
             'Check for doubleclick here and also set the CurrentCell here to row 0 
             If dgMessages.Columns("User").HeaderText <> "Received From" And _bRestore = False Then

@@ -112,7 +112,7 @@ Partial Public Class frmPcMessenger
     ''' <summary>
     ''' Applies the receive options for a new message: pop-up, sound and showing it.
     ''' </summary>
-    Private Sub SetSettings(ByVal sRemoteUser As String)
+    Private Sub ApplyReceiveOptions(ByVal sRemoteUser As String)
         Try
             If bPopup Or bRecMsg Then RestoreFromTray()
             If bSound Then My.Computer.Audio.Play(sSound.Substring(sSound.IndexOf("|") + 1))

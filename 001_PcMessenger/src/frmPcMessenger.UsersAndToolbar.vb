@@ -390,8 +390,7 @@ Partial Public Class frmPcMessenger
         Try
             If tsBtnPrint.Checked Then
                 tsBtnPrint.Checked = False
-                Dim dgMsg As Integer = dgMessages.Rows.Count
-                If dgMsg > 0 Then
+                If dgMessages.Rows.Count > 0 Then
                     Dim iRowIndx As Integer = dgMessages.CurrentCell.RowIndex
                     If dgMessages.Item("RMark", iRowIndx).Value = "0" Then
                         ShowUnReadMessage(iRowIndx)
@@ -517,12 +516,12 @@ Partial Public Class frmPcMessenger
             End If
             ' IndexOfKey ignores case. A host that is online under another user name is treated as
             ' offline.
-            Dim oi As Integer = lvConnected.Items.IndexOfKey(sHost.ToUpper)
-            If oi = -1 Then
+            Dim iItem As Integer = lvConnected.Items.IndexOfKey(sHost.ToUpper)
+            If iItem = -1 Then
                 MsgBox(sUsr & " appears to be off line, message cannot be sent.", MsgBoxStyle.Information)
                 Exit Sub
-            ElseIf oi >= 0 Then
-                If XMLWriter.GetUser(lvConnected.Items(oi).Text).ToUpper <> XMLWriter.GetUser(sUsr).ToUpper Then
+            ElseIf iItem >= 0 Then
+                If XMLWriter.GetUser(lvConnected.Items(iItem).Text).ToUpper <> XMLWriter.GetUser(sUsr).ToUpper Then
                     MsgBox(sUsr & " appears to be off line, message cannot be sent.", MsgBoxStyle.Information)
                     Exit Sub
                 End If
@@ -554,8 +553,7 @@ Partial Public Class frmPcMessenger
             rtfTxt.SelectedRtf = sMsgRtf
 
             ' This is a UTC time with no zone suffix.
-            Dim oUdt As DateTime = DateTime.UtcNow
-            Dim sUdt As String = oUdt.ToString("yyyy-MM-ddTHH:mm:ss")
+            Dim sUdt As String = DateTime.UtcNow.ToString("yyyy-MM-ddTHH:mm:ss")
 
             Dim sRead As String
 
@@ -563,7 +561,7 @@ Partial Public Class frmPcMessenger
                 ShowUnReadMessage(iRowIndx)
             End If
 
-            Dim iMaxPoint As Integer
+            Dim iRtfBytes As Integer
 
             sTcpRTFSnd = ""
             sTcpRTFSnd = Trim(rtfTxt.Rtf)
@@ -572,9 +570,9 @@ Partial Public Class frmPcMessenger
             ' This counts the RTF as UTF-16 bytes, two per character. The limit 57 * 1024 is
             ' 58,368 bytes, about 29,184 characters. At or above it the reply goes over TCP as
             ' plain text only. Below it the reply goes over UDP with both the text and the RTF.
-            iMaxPoint = System.Text.ASCIIEncoding.Unicode.GetByteCount(sTcpRTFSnd)
+            iRtfBytes = System.Text.ASCIIEncoding.Unicode.GetByteCount(sTcpRTFSnd)
 
-            If iMaxPoint >= 57 * 1024 Then
+            If iRtfBytes >= 57 * 1024 Then
                 ' The TCP fields differ from the UDP ones: there is no "RM" prefix and no RTF
                 ' field.
                 SendTCPMessage(_LocalMachine & SPL & _LocalUser & SPL & sUdt & SPL & "" & SPL & "R" & SPL & Trim(rtfTxt.Text), sHost, sUsr)

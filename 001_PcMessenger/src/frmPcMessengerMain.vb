@@ -14,7 +14,7 @@ Partial Public Class frmPcMessenger
             Dim sDateFormat As String = "MM/dd/yyyy"
 
 
-            sDateFormat = DateTimeFormatInfo.CurrentInfo.ShortDatePattern.ToString
+            sDateFormat = DateTimeFormatInfo.CurrentInfo.ShortDatePattern
 
             dgMessages.Columns("DateAndTime").DefaultCellStyle.Format = sDateFormat & " hh:mm:ss tt"
 
@@ -99,7 +99,7 @@ Partial Public Class frmPcMessenger
                 ' 10048 is the Winsock "address already in use" error, which is taken to mean
                 ' another copy already holds the port. Any other socket error falls back to port
                 ' 11000.
-                If (oSocketException.ErrorCode = "10048") Then
+                If (oSocketException.ErrorCode = SocketError.AddressAlreadyInUse) Then
                     MsgBox("PcMessenger is already running. Only one instance of PcMessenger is allowed", MsgBoxStyle.Information)
                     Application.Exit()
                     Return
@@ -213,9 +213,9 @@ Partial Public Class frmPcMessenger
 
             MsgBox(ex.Message)
 
-            ' This cleanup mirrors the close path. Clearing _bFlag tells the UDP listener loop to
+            ' This cleanup mirrors the close path. Clearing _bListening tells the UDP listener loop to
             ' stop before its thread is aborted.
-            Udp._bFlag = False
+            Udp._bListening = False
 
             If (IsNothing(_UdpListenThread) = False) Then
                 If (_UdpListenThread.IsAlive = True) Then
@@ -274,18 +274,11 @@ Partial Public Class frmPcMessenger
                 e.Cancel = False
             Else
                 If _bTaskClose = False Then
-                    Dim temp As Short
-                    Dim sClose As String = Udp.sClose
-
-                    Select Case sClose
+                    Select Case Udp.sClose
                         Case "1"
-                            temp = (MessageBox.Show("When you close PcMessenger, you will not receive pop-up messages." & vbCrLf _
+                            If MessageBox.Show("When you close PcMessenger, you will not receive pop-up messages." & vbCrLf _
                             & "Do you want to exit from the program?", "PcMessenger", MessageBoxButtons.YesNo, _
-                            MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.No)
-
-                            ' The Boolean result is held in a Short; True becomes -1, which still
-                            ' compares equal to True.
-                            If temp = True Then
+                            MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.No Then
                                 e.Cancel = True
                                 Exit Sub
                             End If
@@ -320,7 +313,7 @@ Partial Public Class frmPcMessenger
 
             ' The flag is cleared before the joins so the listener can exit on its own within the
             ' one-second wait. Abort is only the backstop.
-            Udp._bFlag = False
+            Udp._bListening = False
 
             If (IsNothing(_UdpListenThread) = False) Then
                 If (_UdpListenThread.IsAlive = True) Then
