@@ -5,7 +5,7 @@ Imports System.Net.Sockets
 Imports System.IO
 
 Module UploadFile
-    Public Event ReplyMessageReceivedTCP(ByVal RemoteHost As String, ByVal RemoteUser As String, ByVal Dateandtime As String, ByVal FileName As String, ByVal MsgType As String, ByVal RtdData As String, ByVal sRtfText As String)
+    Public Event ReplyMessageReceivedTCP(ByVal RemoteHost As String, ByVal RemoteUser As String, ByVal Dateandtime As String, ByVal FileName As String, ByVal MsgType As String, ByVal RtdData As String, ByVal Message As String)
     Public socRec As Socket
     Public socFileRec As Socket
     Public sTcpRTFSnd As String = ""
@@ -51,7 +51,7 @@ Module UploadFile
             sender = Nothing
             RemoteEndPoint = Nothing
         Catch ex As SocketException
-            If ex.ErrorCode = 10060 Then
+            If ex.ErrorCode = SocketError.TimedOut Then
                 Throw New Exception(sRemoteuser & " is not reachable.")
             Else
                 Throw New Exception(ex.Message)
@@ -103,7 +103,7 @@ Module UploadFile
             msgtobesend.Close()
             msgtobesend = Nothing
         Catch ex As SocketException
-            If ex.ErrorCode = 10060 Then
+            If ex.ErrorCode = SocketError.TimedOut Then
                 Throw New Exception(_sRemoteUser & " is not reachable.")
             Else
                 Throw New Exception(ex.Message)
@@ -150,9 +150,9 @@ Module UploadFile
                     ' Fields: machine, user, time, attachments, type, plain text, RTF.
                     Dim datarray As String() = Split(Encoding.UTF8.GetString(msgReceived.ToArray()), Udp.SPL, 7)
                     If datarray.Length = 7 Then
-                        Dim xDoc As String
-                        xDoc = XMLWriter.SaveMessageRTF(datarray(6), True)
-                        RaiseEvent ReplyMessageReceivedTCP(UCase(datarray(0)), datarray(1), datarray(2), datarray(3), datarray(4), xDoc, datarray(5))
+                        Dim sRtfFile As String
+                        sRtfFile = XMLWriter.SaveMessageRTF(datarray(6), True)
+                        RaiseEvent ReplyMessageReceivedTCP(UCase(datarray(0)), datarray(1), datarray(2), datarray(3), datarray(4), sRtfFile, datarray(5))
                     End If
                 End If
             Catch ex As ThreadAbortException

@@ -34,9 +34,7 @@ Module XMLWriter
     ''' file, table or row is missing, or when reading fails.
     ''' </summary>
     Public Function GetScreenSettings(ByVal _User As String, ByVal _Screen As String) As DataRow
-        Dim oRow As DataRow
         Dim oDocument As DataSet
-        Dim oTable As DataTable
         Dim oRows() As DataRow
         Try
             If File.Exists(MUSER) Then
@@ -52,8 +50,7 @@ Module XMLWriter
                 ' turns that into Nothing like the other misses.
                 oRows = oDocument.Tables(_Screen).Select("USER='" & Replace(_User, "'", "''") & "'")
                 If oRows.Length <> 0 Then
-                    oRow = oRows(0)
-                    Return oRow
+                    Return oRows(0)
                 Else
                     Return Nothing
                 End If
@@ -74,7 +71,7 @@ Module XMLWriter
         Dim oDocument As New DataSet
         Dim oTable As DataTable
         Dim oRows() As DataRow
-        Dim blnISOk As Boolean = False
+        Dim blnNewTable As Boolean = False
         oTable = Nothing
 
         If Not System.IO.Directory.Exists(_CUserPath & "\XML") Then
@@ -122,12 +119,12 @@ Module XMLWriter
                 End If
             Catch ex As Exception
                 oTable.RejectChanges()
-                MsgBox(ex.Message.ToString & " Cannot change row to Setting file.")
+                MsgBox(ex.Message & " Cannot change row to Setting file.")
 
             End Try
         Else
             Try
-                blnISOk = True
+                blnNewTable = True
                 oTable = New DataTable(_Screen)
                 oTable.Columns.Add("USER")
                 oTable.Columns.Add("X")
@@ -147,13 +144,13 @@ Module XMLWriter
                 oTable.AcceptChanges()
             Catch ex As Exception
                 oTable.RejectChanges()
-                MsgBox(ex.Message.ToString & " Cannot add new row to Setting file.")
+                MsgBox(ex.Message & " Cannot add new row to Setting file.")
             End Try
         End If
 
         ' A table made here is not yet in the DataSet. An existing one already is, and Tables.Add
         ' throws for a table that already belongs to this DataSet.
-        If blnISOk Then
+        If blnNewTable Then
             oDocument.Tables.Add(oTable)
         End If
         Try
@@ -171,7 +168,7 @@ Module XMLWriter
         Dim oRow As DataRow
         Dim oDocument As New DataSet
         Dim oTable As DataTable = Nothing
-        Dim blnISOk As Boolean
+        Dim blnNewTable As Boolean
         ' A WriteToLog setting of 0 turns logging off, and nothing is created on disk.
         If My.Settings.WriteToLog = 0 Then Exit Sub
 
@@ -200,7 +197,7 @@ Module XMLWriter
             oTable.Columns.Add("RUser")
             oTable.Columns.Add("DT")
             oTable.Columns.Add("MSG")
-            blnISOk = True
+            blnNewTable = True
         End If
         Try
             oRow = oTable.NewRow()
@@ -214,9 +211,9 @@ Module XMLWriter
             oTable.AcceptChanges()
         Catch ex As Exception
             oTable.RejectChanges()
-            MsgBox(ex.Message.ToString & " Cannot add new row to Log file.")
+            MsgBox(ex.Message & " Cannot add new row to Log file.")
         End Try
-        If blnISOk Then
+        If blnNewTable Then
             oDocument.Tables.Add(oTable)
 
         End If
@@ -276,7 +273,7 @@ Module XMLWriter
                             ByVal sRtfMessage As String, ByVal sFileName As String, ByVal bRestore As Boolean, ByVal sMsgType As String)
         Dim oTable As DataTable = Nothing
         Dim oRow As DataRow
-        Dim blnISOk As Boolean
+        Dim blnNewTable As Boolean
         oTable = dsMessage.Tables("History")
 
         If IsNothing(oTable) Then
@@ -289,7 +286,7 @@ Module XMLWriter
             oTable.Columns.Add("RMark")
             oTable.Columns.Add("Attach")
             oTable.Columns.Add("MType")
-            blnISOk = True
+            blnNewTable = True
         End If
 
         Try
@@ -331,7 +328,7 @@ Module XMLWriter
                     i = i + 1
                     If i = 25 Then
                         oTable.RejectChanges()
-                        MsgBox(ex.Message.ToString & " Cannot add new row to Message file.")
+                        MsgBox(ex.Message & " Cannot add new row to Message file.")
                         Exit Do
                     End If
                 End Try
@@ -340,7 +337,7 @@ Module XMLWriter
         End Try
         ' A newly built History table is added after its row, then the set is written again so the
         ' file holds the table.
-        If blnISOk Then
+        If blnNewTable Then
             dsMessage.Tables.Add(oTable)
             dsMessage.WriteXml(MMESSAGE)
         End If
@@ -359,7 +356,6 @@ Module XMLWriter
     Public Function GetUserProfile(ByVal _Machine As String, ByVal _User As String) As DataRow()
         Dim oRows() As DataRow
         Dim oDocument As DataSet
-        Dim oTable As DataTable
         Try
             If File.Exists(MPROFILE) Then
                 oDocument = New DataSet
@@ -389,7 +385,7 @@ Module XMLWriter
         Dim oRow As DataRow
         Dim oDocument As New DataSet
         Dim oTable As DataTable
-        Dim blnISOk As Boolean = False
+        Dim blnNewTable As Boolean = False
         oTable = Nothing
 
         If Not System.IO.Directory.Exists(_CUserPath & "\XML") Then
@@ -420,11 +416,11 @@ Module XMLWriter
                 oTable.AcceptChanges()
             Catch ex As Exception
                 oTable.RejectChanges()
-                MsgBox(ex.Message.ToString & " Cannot change row to Profile file.")
+                MsgBox(ex.Message & " Cannot change row to Profile file.")
             End Try
         Else
             Try
-                blnISOk = True
+                blnNewTable = True
                 oTable = New DataTable("Profile")
                 oTable.Columns.Add("USER")
                 oTable.Columns.Add("MACHINE")
@@ -435,11 +431,11 @@ Module XMLWriter
                 oTable.AcceptChanges()
             Catch ex As Exception
                 oTable.RejectChanges()
-                MsgBox(ex.Message.ToString & " Cannot add new row to Profile file.")
+                MsgBox(ex.Message & " Cannot add new row to Profile file.")
             End Try
         End If
 
-        If blnISOk Then
+        If blnNewTable Then
             oDocument.Tables.Add(oTable)
         End If
         Try
@@ -459,7 +455,7 @@ Module XMLWriter
         Dim oRow As DataRow
         Dim oDocument As New DataSet
         Dim oTable As DataTable
-        Dim blnISOk As Boolean = False
+        Dim blnNewTable As Boolean = False
         oTable = Nothing
 
         If Not System.IO.Directory.Exists(_CUserPath & "\XML") Then
@@ -484,7 +480,7 @@ Module XMLWriter
         ' path and the table keeps its old name. This path needs the group table to exist with a
         ' row; otherwise oTable or Rows(0) throws outside any Try.
         If UCase(_OldGroup) = UCase(_NewGroup) Then
-            blnISOk = False
+            blnNewTable = False
             oRow = oTable.Rows(0)
             oRow.BeginEdit()
             oRow.Item("USER") = _User
@@ -497,7 +493,7 @@ Module XMLWriter
             End If
             oTable = New DataTable(_NewGroup)
             oTable.Columns.Add("USER")
-            blnISOk = True
+            blnNewTable = True
             Try
                 oRow = oTable.NewRow()
                 oRow.Item("USER") = _User
@@ -505,11 +501,11 @@ Module XMLWriter
                 oTable.AcceptChanges()
             Catch ex As Exception
                 oTable.RejectChanges()
-                MsgBox(ex.Message.ToString & " Cannot add new row to Group file.")
+                MsgBox(ex.Message & " Cannot add new row to Group file.")
             End Try
         End If
 
-        If blnISOk Then
+        If blnNewTable Then
             ' Tables.Add throws if a table with the same name is already in the DataSet, so
             ' renaming onto an existing group fails here before anything is written.
             oDocument.Tables.Add(oTable)
@@ -539,30 +535,28 @@ Module XMLWriter
         fi = Nothing
     End Sub
     Public Function FillUser() As DataView
-        Dim Start As System.Collections.IEnumerator
+        Dim oUserEnum As System.Collections.IEnumerator
         Dim oRow As DataRow
         Dim gTable As DataTable
         Dim oRows() As DataRow
-        Dim oFilter As String
 
-        Start = _CollUser.GetEnumerator()
-        Start.Reset()
+        oUserEnum = _CollUser.GetEnumerator()
+        oUserEnum.Reset()
 
         gTable = New DataTable("Users")
         gTable.Columns.Add("Host")
         gTable.Columns.Add("User")
-        While Start.MoveNext()
+        While oUserEnum.MoveNext()
             oRow = gTable.NewRow()
             ' Hosts are upper-cased; user names keep their case.
-            Dim sNewHost As String = DirectCast(Start.Current, AddValue).RemoteHost.ToUpper
-            Dim sNewUser As String = DirectCast(Start.Current, AddValue).RemoteUser
+            Dim sNewHost As String = DirectCast(oUserEnum.Current, AddValue).RemoteHost.ToUpper
+            Dim sNewUser As String = DirectCast(oUserEnum.Current, AddValue).RemoteUser
             Dim sUpperUser As String = UCase(sNewUser)
 
             ' DataTable filters compare case-insensitively by default, so upper-casing does not
             ' change the match. LIKE with a trailing % is a prefix match, and single quotes are
             ' doubled to stay inside the literal.
-            oFilter = "User like '" & Replace(sUpperUser, "'", "''") & "%'"
-            oRows = gTable.Select(oFilter)
+            oRows = gTable.Select("User like '" & Replace(sUpperUser, "'", "''") & "%'")
             ' When the new name is a prefix of an existing one, both rows get their host in
             ' brackets. Example: "sam" from HOST1 then "sam" from HOST2 give "sam[HOST1]" and
             ' "sam[HOST2]". "alex" then "al" give "alex[HOST1]" and "al[HOST2]".
@@ -592,22 +586,20 @@ Module XMLWriter
         Return oView
     End Function
     Public Function FillGroup() As DataView
-        Dim sDoc As New DataSet
+        Dim oDocument As New DataSet
         Dim gTable As New DataTable("Groups")
         Dim oTable As DataTable
-        Dim oRow10 As DataRow
         Dim oRow As DataRow
         Dim sGUser As String
         gTable.Columns.Add("Group")
         gTable.Columns.Add("GUser")
         If File.Exists(MGROUP) Then
-            sDoc.ReadXml(MGROUP)
-            If Not IsNothing(sDoc) Then
-                For Each oTable In sDoc.Tables
+            oDocument.ReadXml(MGROUP)
+            If Not IsNothing(oDocument) Then
+                For Each oTable In oDocument.Tables
                     ' Each group table must hold at least one row with a USER column, or this
                     ' throws and no view is returned.
-                    oRow10 = oTable.Rows(0)
-                    sGUser = oRow10.Item("USER").ToString
+                    sGUser = oTable.Rows(0).Item("USER").ToString
                     oRow = gTable.NewRow()
                     oRow.Item("Group") = oTable.TableName
                     If sGUser = "" Then
@@ -673,7 +665,7 @@ Module XMLWriter
         Dim oRow As DataRow
         Dim oDocument As New DataSet
         Dim oTable As DataTable
-        Dim blnISOk As Boolean = False
+        Dim blnNewTable As Boolean = False
         oTable = Nothing
 
         If Not System.IO.Directory.Exists(_CUserPath & "\XML") Then
@@ -706,7 +698,7 @@ Module XMLWriter
                 oTable.AcceptChanges()
             Catch ex As Exception
                 oTable.RejectChanges()
-                MsgBox(ex.Message.ToString & " Cannot add new row to Networking file.")
+                MsgBox(ex.Message & " Cannot add new row to Networking file.")
             End Try
             oDocument.Tables.Add(oTable)
         Else
@@ -846,7 +838,7 @@ Module XMLWriter
         Dim oRow As DataRow
         Dim oDocument As New DataSet
         Dim oTable As DataTable
-        Dim blnISOk As Boolean = False
+        Dim blnNewTable As Boolean = False
         oTable = Nothing
 
         If Not System.IO.Directory.Exists(_CUserPath & "\XML") Then
@@ -900,7 +892,7 @@ Module XMLWriter
                 oTable.AcceptChanges()
             Catch ex As Exception
                 oTable.RejectChanges()
-                MsgBox(ex.Message.ToString & " Cannot add new row to setting file.")
+                MsgBox(ex.Message & " Cannot add new row to setting file.")
             End Try
             oDocument.Tables.Add(oTable)
         Else
@@ -939,7 +931,7 @@ Module XMLWriter
         Dim oRow As DataRow
         Dim oDocument As New DataSet
         Dim oTable As DataTable
-        Dim blnISOk As Boolean = False
+        Dim blnNewTable As Boolean = False
         oTable = Nothing
 
         If Not System.IO.Directory.Exists(_CUserPath & "\XML") Then
@@ -976,7 +968,7 @@ Module XMLWriter
                 oTable.AcceptChanges()
             Catch ex As Exception
                 oTable.RejectChanges()
-                MsgBox(ex.Message.ToString & " Cannot add new row to setting file.")
+                MsgBox(ex.Message & " Cannot add new row to setting file.")
             End Try
             oDocument.Tables.Add(oTable)
         Else
@@ -1006,16 +998,15 @@ Module XMLWriter
     ''' with no increment, so 2.
     ''' </summary>
     Private Function Weeknumber() As Integer
-        Dim iDay As DateTime
-        iDay = DateTime.Today
-        Dim intDayIndex As Integer = iDay.DayOfYear
-        Dim intWeekDay As Integer = iDay.DayOfWeek - 1
+        Dim dtToday As DateTime
+        dtToday = DateTime.Today
+        Dim intDayIndex As Integer = dtToday.DayOfYear
+        Dim intWeekDay As Integer = dtToday.DayOfWeek - 1
         Dim intStartDate As Integer = intDayIndex - intWeekDay
-        Dim intDays As Integer
         Dim intWeekNumber As Integer
         Try
             intWeekNumber = Math.Floor(intStartDate / 7)
-            If iDay.DayOfWeek >= DayOfWeek.Monday Then
+            If dtToday.DayOfWeek >= DayOfWeek.Monday Then
                 intWeekNumber = intWeekNumber + 1
             End If
             ' Week 53 folds into 52 and anything below 1 into 1.
@@ -1031,10 +1022,10 @@ Module XMLWriter
         End Try
     End Function
     ''' <summary>
-    ''' This has the same name as the public WriteToLogFile but a different signature. It seeds a
-    ''' history log whose root is Log, so Messages elements can be appended under DocumentElement.
+    ''' Seeds a history log whose root is Log, so Messages elements can be appended under
+    ''' DocumentElement.
     ''' </summary>
-    Private Sub WriteToLogFile(ByVal fi As FileInfo)
+    Private Sub SeedLogHistoryFile(ByVal fi As FileInfo)
         Dim dt As DateTime = DateTime.UtcNow()
         Dim sw As StreamWriter = fi.CreateText()
         sw.WriteLine("<?xml version=""1.0"" standalone=""yes""?>")
@@ -1046,16 +1037,16 @@ Module XMLWriter
     Public Sub WriteToLogHistoryFile(ByVal _sFromUser As String, ByVal _sToUser As String, ByVal _sMessage As String, _
                               ByVal _sRtfMessage As String, ByVal _sAttachment As String, ByVal _sMsgType As String)
         Dim oElement As XmlElement
-        Dim xri As XmlElement
-        Dim xrd As DateTime
-        Dim xml As XmlElement
+        Dim oDateAndTime As XmlElement
+        Dim dtNow As DateTime
+        Dim oFrom As XmlElement
         Dim fi As FileInfo
-        Dim xrj As XmlElement
-        Dim sfilelenght As Long
-        Dim xre As XmlElement
+        Dim oMessage As XmlElement
+        Dim lSizeLimitKB As Long
+        Dim oRtfMessage As XmlElement
         Dim xmldoc As XmlDocument
-        Dim x As XmlNode
-        Dim xrg As XmlElement
+        Dim oRoot As XmlNode
+        Dim oField As XmlElement
         Try
             ' Nothing is written, and no message is shown, when the log folder is missing.
             If Not System.IO.Directory.Exists(sFileLocation) Then
@@ -1064,11 +1055,11 @@ Module XMLWriter
             Dim sLogFileName As String = ""
             Dim sFileOption As String() = sSchedule.Split(New Char() {"|"})
             Dim sDuration As String = sFileOption(0)
-            ' The schedule has the form "kind|limit". sfilelenght is read before the length check,
+            ' The schedule has the form "kind|limit". lSizeLimitKB is read before the length check,
             ' so a schedule with no "|" throws here and ends in the message box below. A limit
             ' that is not a number throws the same way. With more than two parts, nothing is
             ' written.
-            sfilelenght = sFileOption(1)
+            lSizeLimitKB = sFileOption(1)
             Dim iIndex As Integer
             If sFileOption.Length = 2 Then
                 ' M writes pclog-user-MM-yyyy.xml and W writes pclog-user-wN-yyyy.xml with N from
@@ -1088,7 +1079,7 @@ Module XMLWriter
                             Dim oInfo As New FileInfo(sFileLocation & sLogFileName)
                             ' The size is divided by 1024 and rounded to whole KB by CInt, so
                             ' 51,700 bytes counts as 50 KB and does not pass a limit of 50.
-                            If CInt(oInfo.Length / 1024) > sfilelenght Then
+                            If CInt(oInfo.Length / 1024) > lSizeLimitKB Then
                                 sLogFileName = "pclog-" & _LocalUser & "-" & (iIndex + 1) & ".xml"
                                 Exit For
                             End If
@@ -1106,10 +1097,10 @@ Module XMLWriter
 
             fi = New FileInfo(sLogFileName)
             If Not fi.Exists Then
-                WriteToLogFile(fi)
+                SeedLogHistoryFile(fi)
             Else
                 If fi.Length = 0 Then
-                    WriteToLogFile(fi)
+                    SeedLogHistoryFile(fi)
                 End If
             End If
             fi = Nothing
@@ -1117,46 +1108,46 @@ Module XMLWriter
             xmldoc.Load(sLogFileName)
 
 
-            x = xmldoc.DocumentElement
+            oRoot = xmldoc.DocumentElement
 
 
-            xrd = DateTime.UtcNow()
+            dtNow = DateTime.UtcNow()
 
 
             ' Each call appends one Messages element under the root and saves the whole file, so
             ' the cost grows with the file.
             oElement = xmldoc.CreateElement("Messages")
-            x.AppendChild(oElement)
+            oRoot.AppendChild(oElement)
 
-            xri = xmldoc.CreateElement("DateAndTime")
+            oDateAndTime = xmldoc.CreateElement("DateAndTime")
             ' UTC in the invariant sortable "s" format, yyyy-MM-ddTHH:mm:ss.
-            xri.InnerText = xrd.ToString("s", DateTimeFormatInfo.InvariantInfo)
-            oElement.AppendChild(xri)
+            oDateAndTime.InnerText = dtNow.ToString("s", DateTimeFormatInfo.InvariantInfo)
+            oElement.AppendChild(oDateAndTime)
 
-            xml = xmldoc.CreateElement("From")
-            xml.InnerText = _sFromUser
-            oElement.AppendChild(xml)
+            oFrom = xmldoc.CreateElement("From")
+            oFrom.InnerText = _sFromUser
+            oElement.AppendChild(oFrom)
 
-            xrg = xmldoc.CreateElement("To")
-            xrg.InnerText = _sToUser
-            oElement.AppendChild(xrg)
+            oField = xmldoc.CreateElement("To")
+            oField.InnerText = _sToUser
+            oElement.AppendChild(oField)
 
-            xrj = xmldoc.CreateElement("Message")
+            oMessage = xmldoc.CreateElement("Message")
             ' InnerText escapes markup, so message text containing < or & is kept as text.
-            xrj.InnerText = _sMessage
-            oElement.AppendChild(xrj)
+            oMessage.InnerText = _sMessage
+            oElement.AppendChild(oMessage)
 
-            xre = xmldoc.CreateElement("RMSG")
-            xre.InnerText = _sRtfMessage
-            oElement.AppendChild(xre)
+            oRtfMessage = xmldoc.CreateElement("RMSG")
+            oRtfMessage.InnerText = _sRtfMessage
+            oElement.AppendChild(oRtfMessage)
 
-            xrg = xmldoc.CreateElement("Attach")
-            xrg.InnerText = _sAttachment
-            oElement.AppendChild(xrg)
+            oField = xmldoc.CreateElement("Attach")
+            oField.InnerText = _sAttachment
+            oElement.AppendChild(oField)
 
-            xrg = xmldoc.CreateElement("MType")
-            xrg.InnerText = _sMsgType
-            oElement.AppendChild(xrg)
+            oField = xmldoc.CreateElement("MType")
+            oField.InnerText = _sMsgType
+            oElement.AppendChild(oField)
             xmldoc.Save(sLogFileName)
         Catch ex As Exception
             MsgBox(ex.Message)
