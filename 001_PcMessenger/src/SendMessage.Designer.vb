@@ -88,7 +88,7 @@ Partial Class SendMessage
     Private _sFilename As String
     Private _bSelected As Boolean
     Private _iFileCount As Integer
-    Private _DAtteched As String
+    Private _sAttachedPaths As String
     Private _DAttFile As String
     Private ilp As ImageListPopup
     Private strDDict As String

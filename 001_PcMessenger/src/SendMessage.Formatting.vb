@@ -45,7 +45,7 @@ Partial Public Class SendMessage
 #Region " Color Button "
     Private Sub tsbtnColor_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbtnColor.Click
         Dim MyDialog As New ColorDialog()
-        blnFlag = True
+        blnSkipActivation = True
         If MyDialog.ShowDialog() = DialogResult.OK Then txtMessages.SelectionColor = MyDialog.Color
         txtMessages.Focus()
         MyDialog.Dispose()
@@ -203,12 +203,12 @@ Partial Public Class SendMessage
 #End Region
 
 #Region " AddListValue - Users "
-    Private Sub AddListValue(ByVal ListItems2 As ListView.ListViewItemCollection)
+    Private Sub AddListValue(ByVal UserItems As ListView.ListViewItemCollection)
         Dim NewItem As ListViewItem
         Dim LstItem As ListViewItem
         'clears list then adds users to to listview
         lvUHidden.Items.Clear()
-        For Each LstItem In ListItems2
+        For Each LstItem In UserItems
             ' The item is cloned because a ListViewItem cannot belong to two ListViews at once.
             NewItem = LstItem.Clone
             ' Items are keyed by Name, so a second item with the same Name is skipped.
@@ -228,14 +228,14 @@ Partial Public Class SendMessage
     ''' Both hidden lists are cleared first, so they hold only the given items. Any exception is
     ''' swallowed, which can leave them partly filled.
     ''' </summary>
-    Public Sub AddListValue(ByVal ListItems1 As ListView.ListViewItemCollection, ByVal ListItems2 As ListView.ListViewItemCollection)
+    Public Sub AddListValue(ByVal GroupItems As ListView.ListViewItemCollection, ByVal UserItems As ListView.ListViewItemCollection)
         Try
             Dim NewItem As ListViewItem
             Dim LstItem As ListViewItem
             'clears list then adds Groups to listview
             lvGHidden.Items.Clear()
             lvUHidden.Items.Clear()
-            For Each LstItem In ListItems1
+            For Each LstItem In GroupItems
                 NewItem = LstItem.Clone
                 If Not lvGHidden.Items.ContainsKey(NewItem.Name) Then
                     NewItem.Name = LstItem.Name
@@ -245,7 +245,7 @@ Partial Public Class SendMessage
                 End If
             Next
             'adds users to listview
-            For Each LstItem In ListItems2
+            For Each LstItem In UserItems
                 NewItem = LstItem.Clone
                 If Not lvUHidden.Items.ContainsKey(NewItem.Name) Then
                     NewItem.Name = LstItem.Name
@@ -388,8 +388,7 @@ Partial Public Class SendMessage
                 ' The image is checked first, so it wins when the clipboard holds both an image
                 ' and text.
                 If System.Windows.Forms.Clipboard.ContainsImage Then
-                    Dim dfImage As System.Windows.Forms.DataFormats.Format = System.Windows.Forms.DataFormats.GetFormat(System.Windows.Forms.DataFormats.Bitmap)
-                    Me.txtMessages.Paste(dfImage)
+                    Me.txtMessages.Paste(System.Windows.Forms.DataFormats.GetFormat(System.Windows.Forms.DataFormats.Bitmap))
                 Else
                     If System.Windows.Forms.Clipboard.ContainsText Then
                         Me.txtMessages.Paste()
@@ -497,15 +496,14 @@ Partial Public Class SendMessage
 
 #Region " Drag Drop Events "
     Private Sub txtMessages_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtMessages.DragDrop
-        Dim i As String
+        Dim sFile As String
         Try
             If Not IsNothing(e.Data.GetData(DataFormats.FileDrop)) Then
                 ' Every dropped file is loaded as a bitmap, so a file that is not an image throws on
                 ' FromFile, and the error is shown.
-                For Each i In e.Data.GetData(DataFormats.FileDrop)
+                For Each sFile In e.Data.GetData(DataFormats.FileDrop)
                     e.Effect = DragDropEffects.None
-                    Dim objOldFile As String = i
-                    Dim objFile As Bitmap = CType(Bitmap.FromFile(objOldFile), Bitmap)
+                    Dim objFile As Bitmap = CType(Bitmap.FromFile(sFile), Bitmap)
                     Clipboard.SetImage(objFile)
                     If Clipboard.ContainsImage Then
                         Dim dfImage As DataFormats.Format = DataFormats.GetFormat(DataFormats.Bitmap)
@@ -544,8 +542,7 @@ Partial Public Class SendMessage
                 ' An image is preferred to text. The clipboard is cleared afterwards, so a second
                 ' Ctrl+V pastes nothing.
                 If Clipboard.ContainsImage Then
-                    Dim dfImage As DataFormats.Format = DataFormats.GetFormat(DataFormats.Bitmap)
-                    txtMessages.Paste(dfImage)
+                    txtMessages.Paste(DataFormats.GetFormat(DataFormats.Bitmap))
                 Else
                     If Clipboard.ContainsText Then
                         txtMessages.Paste()

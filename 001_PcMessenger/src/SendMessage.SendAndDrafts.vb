@@ -61,23 +61,23 @@ Partial Public Class SendMessage
                 Else
                     ' For groups, the GUser value becomes the recipient string. It is split later
                     ' by the same "|" and "\" rules as the multi list.
-                    _sSelectdMachine = Me.tscboUsers.ComboBox.SelectedValue
+                    _sSelectedRecipients = Me.tscboUsers.ComboBox.SelectedValue
                 End If
             ElseIf rdoMulti.Checked Then
                 ' The string is reset so that a send attempted earlier adds nothing to it.
-                _sSelectdMachine = ""
+                _sSelectedRecipients = ""
                 ' The ticks of a still open frmMulti are taken as its closing would hand them back.
                 Dim omulti As frmMulti = Application.OpenForms("frmMulti")
                 If Not IsNothing(omulti) Then AddListValue(omulti.lvGroups.Items, omulti.lvUsers.Items)
                 For Each item As ListViewItem In lvUHidden.CheckedItems
                     ' User entries are built as "user\host|" because lvUHidden items carry the
                     ' host as Name and the user as Text. Group entries contribute only their Name.
-                    _sSelectdMachine &= XMLWriter.GetUser(item.Text) & "\" & item.Name & "|"
+                    _sSelectedRecipients &= XMLWriter.GetUser(item.Text) & "\" & item.Name & "|"
                 Next
                 For Each item As ListViewItem In Me.lvGHidden.CheckedItems
-                    _sSelectdMachine &= item.Name & "|"
+                    _sSelectedRecipients &= item.Name & "|"
                 Next
-                If _sSelectdMachine.Length = 0 Then
+                If _sSelectedRecipients.Length = 0 Then
                     MsgBox("Please select user(s) or group(s) to send message.", MsgBoxStyle.Information)
                     Exit Sub
                 End If
@@ -100,11 +100,11 @@ Partial Public Class SendMessage
                 Dim arrSlctMach() As String
                 ' RemoveEmptyEntries drops the empty piece left by the trailing "|" on every
                 ' entry.
-                arrSlctMach = _sSelectdMachine.Split(New Char() {"|"c}, StringSplitOptions.RemoveEmptyEntries)
+                arrSlctMach = _sSelectedRecipients.Split(New Char() {"|"c}, StringSplitOptions.RemoveEmptyEntries)
 
                 Dim sMac As String = ""
                 Dim strException As String = ""
-                Dim arrExcept As New ArrayList
+                Dim arrSentMachines As New ArrayList
                 Dim sBuffer As String = ""
                 For Each s1 As String In arrSlctMach
                     sMac = s1
@@ -130,9 +130,9 @@ Partial Public Class SendMessage
                             ' entry for the machine must carry the same user as the selected one;
                             ' if it does not, the recipient is reported as not sent.
                             If UCase(oAddValue.RemoteHost) = UCase(sRemoteMachine) And UCase(oAddValue.RemoteUser) = UCase(sRemoteUser) Then
-                                ' arrExcept makes sure each machine gets only one copy per send.
+                                ' arrSentMachines makes sure each machine gets only one copy per send.
                                 ' For example, "bob\PC7|bob\PC7|" sends once.
-                                If arrExcept.Contains(sRemoteMachine) = False Then
+                                If arrSentMachines.Contains(sRemoteMachine) = False Then
                                     _iFileCount += 1
                                     Try
                                         sslblsndMsg.Text = "  Sending Message to " & sRemoteUser & " ... "
@@ -145,7 +145,7 @@ Partial Public Class SendMessage
                                         strException &= vbCrLf & sRemoteUser & " : " & ex.Message
 
                                     End Try
-                                    arrExcept.Add(sRemoteMachine)
+                                    arrSentMachines.Add(sRemoteMachine)
                                 End If
                             Else
                                 strException &= vbCrLf & sRemoteUser
@@ -201,11 +201,11 @@ Partial Public Class SendMessage
 #Region " Draft "
     ''' <summary>
     ''' Saves the RTF in the draft folder and a "D" row with the chosen recipient, the text and the
-    ''' attachment paths (_DAtteched). The window stays open.
+    ''' attachment paths (_sAttachedPaths). The window stays open.
     ''' </summary>
     Private Sub tsbtnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnSave.Click
         Try
-            Call XMLWriter.WriteMessage(tscboUsers.ComboBox.Text, tscboUsers.ComboBox.SelectedValue, "", txtMessages.Text, XMLWriter.SaveDraft(txtMessages.Rtf), _DAtteched, False, "D")
+            Call XMLWriter.WriteMessage(tscboUsers.ComboBox.Text, tscboUsers.ComboBox.SelectedValue, "", txtMessages.Text, XMLWriter.SaveDraft(txtMessages.Rtf), _sAttachedPaths, False, "D")
             sslblsndMsg.Text = "  Message saved to the Draft Folder"
         Catch ex As Exception
             ShowError(ex.Message, MsgBoxStyle.Critical)
@@ -253,7 +253,7 @@ Partial Public Class SendMessage
             lblUser_Click(Nothing, Nothing)
             For Each sPath As String In dgDraft.CurrentRow.Cells("Attach").Value.ToString.Split(New Char() {"|"c}, StringSplitOptions.RemoveEmptyEntries)
                 If ShowAttachment(sPath) Then
-                    _DAtteched = _DAtteched & "|" & sPath
+                    _sAttachedPaths = _sAttachedPaths & "|" & sPath
                     _bAttachment = True
                 End If
             Next
@@ -291,13 +291,12 @@ Partial Public Class SendMessage
     Private Sub tsbtnSendFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnSendFile.Click
         Dim ofd As New OpenFileDialog
         Try
-            Dim result As DialogResult = ofd.ShowDialog()
-            If result = Windows.Forms.DialogResult.OK Then
+            If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 _sPath = ofd.FileName
                 _sFilename = _sPath.Substring(_sPath.LastIndexOf("\") + 1)
                 ' Each attached path is appended with a leading "|".
                 If Me.ShowAttachment(_sPath) Then
-                    _DAtteched = _DAtteched & "|" & _sPath
+                    _sAttachedPaths = _sAttachedPaths & "|" & _sPath
                     _bAttachment = True
                 End If
             Else
@@ -415,19 +414,18 @@ Partial Public Class SendMessage
     ''' </summary>
     Private Sub StartMessageSend(ByVal sRemoteUser As String, ByVal sRemoteMachine As String)
         Try
-            Dim sDatTim As DateTime = DateTime.UtcNow
-            Dim sSendTime As String = sDatTim.ToString("yyyy-MM-ddTHH:mm:ss")
+            Dim sSendTime As String = DateTime.UtcNow.ToString("yyyy-MM-ddTHH:mm:ss")
             Dim sAttchment As String
             UploadFile.sTcpRTFSnd = ""
             UploadFile.sTcpRTFSnd = txtMessages.Rtf
 
-            Dim sContact As String
-            sAttchment = "" : sContact = ""
+            Dim sRtfFile As String
+            sAttchment = "" : sRtfFile = ""
             If _bAttachment = True Then
                 ' Attachments are uploaded to each recipient before the message text is sent.
                 sAttchment = SendAttachment(sRemoteMachine, sRemoteUser)
             End If
-            sContact = XMLWriter.SaveMessageRTF(UploadFile.sTcpRTFSnd, False)
+            sRtfFile = XMLWriter.SaveMessageRTF(UploadFile.sTcpRTFSnd, False)
 
             ' 57344 bytes is 56 × 1024, counted as UTF-16 bytes of the RTF. For example, 30,000
             ' RTF characters are 60,000 bytes and go over TCP. At or above the limit the payload
@@ -442,7 +440,7 @@ Partial Public Class SendMessage
             UploadFile.sTcpRTFSnd = ""
 
             'Write Message detail to xml file
-            Call XMLWriter.WriteMessage(sRemoteUser, sRemoteMachine, sSendTime, txtMessages.Text, sContact, "", True, "S")
+            Call XMLWriter.WriteMessage(sRemoteUser, sRemoteMachine, sSendTime, txtMessages.Text, sRtfFile, "", True, "S")
 
             ' The main window's grid is refreshed only for sends to another machine.
             If sRemoteMachine.ToUpper <> _LocalMachine.ToUpper Then
@@ -469,8 +467,7 @@ Partial Public Class SendMessage
 
             ' The history log is written only when bSentMsg is set.
             If bSentMsg = True Then
-                Dim sTxtMessage As String = txtMessages.Text
-                Call XMLWriter.WriteToLogHistoryFile(_LocalUser, sRemoteUser, sTxtMessage, sContact, "", "S")
+                Call XMLWriter.WriteToLogHistoryFile(_LocalUser, sRemoteUser, txtMessages.Text, sRtfFile, "", "S")
             End If
         Catch ex As Exception
             Throw ex
@@ -484,24 +481,24 @@ Partial Public Class SendMessage
     ''' </summary>
     Private Function SendAttachment(ByVal sRemoteMachine As String, ByVal sRemoteUser As String) As String
         'Send attachment over the lan.
-        Dim _iAttachmentCount As Integer
-        Dim sFullFile As String = ""
-        For _iAttachmentCount = 0 To Me.lvAttachment.Items.Count - 1
-            sFullFile = sFullFile & Me.lvAttachment.Items(_iAttachmentCount).Name & "|"
+        Dim iAttachment As Integer
+        Dim sFileNames As String = ""
+        For iAttachment = 0 To Me.lvAttachment.Items.Count - 1
+            sFileNames = sFileNames & Me.lvAttachment.Items(iAttachment).Name & "|"
             Dim arrParam(3) As String
             arrParam(0) = sRemoteMachine
-            arrParam(1) = Me.lvAttachment.Items(_iAttachmentCount).Tag
+            arrParam(1) = Me.lvAttachment.Items(iAttachment).Tag
             arrParam(2) = sRemoteUser
-            arrParam(3) = Me.lvAttachment.Items(_iAttachmentCount).Name
+            arrParam(3) = Me.lvAttachment.Items(iAttachment).Name
             Try
                 UploadFile.SendMesFile(arrParam)
             Catch ex As Exception
                 Throw ex
             End Try
 
-        Next _iAttachmentCount
+        Next iAttachment
 
-        Return sFullFile
+        Return sFileNames
     End Function
 
 #End Region

@@ -5,11 +5,11 @@ Partial Public Class SendMessage
     Inherits System.Windows.Forms.Form
 
     Private _ContextMenu As New ContextMenu
-    Public _sSelectdMachine As String = ""
+    Public _sSelectedRecipients As String = ""
     Public _bReply As Boolean = False     'denotes if it is a reply msg
     Private _bAttachment As Boolean = False
     Private _sNewSelected As String = ""
-    Private blnFlag As Boolean = False
+    Private blnSkipActivation As Boolean = False
 
     Private oSpell As PolarSpellChecker.SpellChecker = New PolarSpellChecker.SpellChecker
     Private blnIgnor As Boolean = False
@@ -26,16 +26,16 @@ Partial Public Class SendMessage
     End Sub
 
     ''' <summary>
-    ''' _Idx is the draft row reopened in Load. Tag tells the three modes apart: "NMSG", "RMSG" or a
-    ''' number.
+    ''' iDraftIndex is the draft row reopened in Load. Tag tells the three modes apart: "NMSG",
+    ''' "RMSG" or a number.
     ''' </summary>
-    Sub New(ByVal _Idx As Integer)
+    Sub New(ByVal iDraftIndex As Integer)
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        Tag = _Idx
+        Tag = iDraftIndex
     End Sub
 
     ''' <summary>
@@ -91,9 +91,9 @@ Partial Public Class SendMessage
             AddHandler Udp.UserLogOut, AddressOf UserLogOut
 
             Dim ff As FontFamily
-            Dim iret As Integer
-            Dim PrevDt As DataRow
-            Dim vPrevUser As DataView
+            Dim iImageCount As Integer
+            Dim PrevRow As DataRow
+            Dim vUsers As DataView
             'Writing the font names that windows supports to start-of-row "item" in the tool strip.
             For Each ff In FontFamily.Families
                 'Here we used (.items.add()) which means an item in the combo box as
@@ -122,24 +122,24 @@ Partial Public Class SendMessage
                 tscboSize.SelectedItem = 9
             End If
 
-            iret = XMLWriter.LoadImages()
+            iImageCount = XMLWriter.LoadImages()
             ' LoadImages returns the image count; zero leaves the emoticon button disabled.
-            If iret <> 0 Then
+            If iImageCount <> 0 Then
                 ilp = New ImageListPopup
                 'noOfImages, imagesInRow
-                ilp.Init(XMLWriter.imageList, 10, 10, Val(iret / 4), 4)
+                ilp.Init(XMLWriter.imageList, 10, 10, Val(iImageCount / 4), 4)
                 AddHandler ilp.ItemClick, AddressOf OnItemClicked
             Else
                 Me.tsbtnEmotion.Enabled = False
             End If
 
             'Restore previous size, location.
-            PrevDt = XMLWriter.GetScreenSettings(Udp._LocalUser, "MChat")
-            If Not IsNothing(PrevDt) Then
+            PrevRow = XMLWriter.GetScreenSettings(Udp._LocalUser, "MChat")
+            If Not IsNothing(PrevRow) Then
                 ' The saved X/Y and WIDTH/HEIGHT are the values written on close; ClientSize is
                 ' used in both places so borders are not counted twice.
-                Me.Location = New Point(PrevDt("X"), PrevDt("Y"))
-                Me.ClientSize = New Size(PrevDt("WIDTH"), PrevDt("HEIGHT"))
+                Me.Location = New Point(PrevRow("X"), PrevRow("Y"))
+                Me.ClientSize = New Size(PrevRow("WIDTH"), PrevRow("HEIGHT"))
             End If
 
             'spell check - start
@@ -241,17 +241,17 @@ SpellEnd:
             'set default message selection to group
             If Not _bReply Then
                 ' If the main window is not open, no recipient mode is chosen.
-                Dim ifrm As frmPcMessenger = System.Windows.Forms.Application.OpenForms("frmPcMessenger")
-                If Not IsNothing(ifrm) Then
-                    If ifrm.lvConnected.SelectedItems.Count > 0 Then
+                Dim ofrmMain As frmPcMessenger = System.Windows.Forms.Application.OpenForms("frmPcMessenger")
+                If Not IsNothing(ofrmMain) Then
+                    If ofrmMain.lvConnected.SelectedItems.Count > 0 Then
                         ' One selected contact gives single-user mode; several pass every
                         ' connected item to the multi-user list.
-                        If ifrm.lvConnected.SelectedItems.Count = 1 Then
+                        If ofrmMain.lvConnected.SelectedItems.Count = 1 Then
                             rdoUser.Checked = True
-                            _sNewSelected = ifrm.lvConnected.SelectedItems(0).Name
+                            _sNewSelected = ofrmMain.lvConnected.SelectedItems(0).Name
                             rdoUser_Click(Nothing, Nothing)
                         Else
-                            AddListValue(ifrm.lvConnected.Items)
+                            AddListValue(ofrmMain.lvConnected.Items)
                             rdoMulti.Checked = True
                             rdoMulti_Click(Nothing, Nothing)
                         End If
@@ -269,10 +269,10 @@ SpellEnd:
                 rdoUser.Checked = True
                 rdoUser_Click(Nothing, Nothing)
             End If
-            vPrevUser = XMLWriter.FillUser
-            For Each _Cusr As DataRow In vPrevUser.Table.Rows
+            vUsers = XMLWriter.FillUser
+            For Each oUserRow As DataRow In vUsers.Table.Rows
                 ' Items are keyed by Host and show User, with image index 0.
-                lvUHidden.Items.Add(_Cusr("Host"), _Cusr("User"), 0)
+                lvUHidden.Items.Add(oUserRow("Host"), oUserRow("User"), 0)
             Next
             lvUHidden.Sort()
 
@@ -322,9 +322,9 @@ SpellEnd:
     Private Sub SendMessage_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
         If _bReply Then
-            ' blnFlag skips exactly one activation without moving the caret, then resets.
-            If blnFlag Then
-                blnFlag = False
+            ' blnSkipActivation skips exactly one activation without moving the caret, then resets.
+            If blnSkipActivation Then
+                blnSkipActivation = False
             Else
                 ' A reply is reactivated with the caret after the quote.
                 txtMessages.SelectAll()
