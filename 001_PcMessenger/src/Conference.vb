@@ -377,8 +377,8 @@ Public Class Conference
 
                 SetConversationText(Color.Red, arrFile(0) & ", file copied successfully." & vbNewLine)
 
-            Catch sex As SocketException
-                ShowError(sex.ErrorCode & " : " & sex.Message, MsgBoxStyle.Critical)
+            Catch ex As SocketException
+                ShowError(ex.ErrorCode & " : " & ex.Message, MsgBoxStyle.Critical)
             Catch ex As Exception
                 ShowError(ex.Message, MsgBoxStyle.Critical)
             End Try
@@ -390,18 +390,18 @@ Public Class Conference
             Dim MessageFont As New Font("Arial", 8, FontStyle.Bold, GraphicsUnit.Point)
             Dim lblMessage As Label, lnkAccept As LinkLabel, lnkCancel As LinkLabel
             Dim ctrlLabel As Label
-            Dim x As Integer
+            Dim PanelWidth As Integer
 
             If txtConversation.Width > 0 Then
-                x = txtConversation.Width
+                PanelWidth = txtConversation.Width
             Else
-                x = 486
+                PanelWidth = 486
             End If
 
             lblMessage = New Label
             lblMessage.Text = _sMessage
             lblMessage.Name = "lblMessage"
-            lblMessage.Width = x
+            lblMessage.Width = PanelWidth
             lblMessage.Font = MessageFont
             lblMessage.Height = 20
 
@@ -423,20 +423,20 @@ Public Class Conference
 
             pnlFile = New Panel
             pnlFile.BackColor = Color.AliceBlue
-            pnlFile.Size = New Size(x, 40)
+            pnlFile.Size = New Size(PanelWidth, 40)
             pnlFile.BorderStyle = BorderStyle.FixedSingle
             pnlFile.Anchor = AnchorStyles.Left Or AnchorStyles.Right
 
             If _bNewConference = True Then
                 ' The inviter's note, if any, stands beside the links.
-                ctrlLabel = New Label With {.Text = _sNote, .Name = "lblNote", .Location = New Point(100, 22), .Size = New Size(x - 100, 20), .Font = MessageFont}
+                ctrlLabel = New Label With {.Text = _sNote, .Name = "lblNote", .Location = New Point(100, 22), .Size = New Size(PanelWidth - 100, 20), .Font = MessageFont}
                 pnlFile.Controls.AddRange(New Control() {lblMessage, lnkAccept, lnkCancel, ctrlLabel})
             Else
                 ctrlLabel = New Label
                 ctrlLabel.Text = "[" & _sFilename & "] [" & Math.Ceiling(Val(_sFileSize) / 1024) & " KB]"
                 ctrlLabel.Name = "lblFile"
                 ctrlLabel.Location = New Point(100, 22)
-                ctrlLabel.Size = New Size(x - 100, 20)
+                ctrlLabel.Size = New Size(PanelWidth - 100, 20)
                 ctrlLabel.Font = New Font("Verdana", 6.5, FontStyle.Bold, GraphicsUnit.Point)
                 ctrlLabel.ForeColor = Color.Red
                 ctrlLabel.Anchor = AnchorStyles.Left Or AnchorStyles.Right

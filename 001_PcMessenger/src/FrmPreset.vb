@@ -13,7 +13,7 @@ Public Class FrmPreset
     ''' </summary>
     Private dsXml As New DataSet
     Private sAppPath As String = XMLWriter._CUserPath
-    Private sStartupPath As String = sAppPath & "\XML" & "\Settings" & "\Preset.xml"
+    Private sPresetFile As String = sAppPath & "\XML" & "\Settings" & "\Preset.xml"
     Private sMode As String
     Private ofrmMes As Form
     Dim ilp As ImageListPopup
@@ -54,12 +54,12 @@ Public Class FrmPreset
             FillPresetGrid(Udp._LocalUser)
 
             'Load Images
-            Dim nTotSize As Integer = XMLWriter.LoadImages
+            Dim nImageCount As Integer = XMLWriter.LoadImages
             ' Any non-zero image count counts as True.
-            If nTotSize Then
+            If nImageCount Then
                 ilp = New ImageListPopup
                 ' CInt rounds halves to even, so 18 images give 4 and 22 give 6.
-                ilp.Init(XMLWriter.imageList, 10, 10, CInt(Val(nTotSize / 4)), 4)
+                ilp.Init(XMLWriter.imageList, 10, 10, CInt(Val(nImageCount / 4)), 4)
                 AddHandler ilp.ItemClick, New ImageListPopupEventHandler(AddressOf OnItemClicked)
             Else
                 btnEmoticon.Enabled = False
@@ -104,7 +104,7 @@ Public Class FrmPreset
             End If
 
             Dim fi As FileInfo
-            fi = New FileInfo(sStartupPath)
+            fi = New FileInfo(sPresetFile)
             If fi.Exists = False Then
                 ' A missing or zero-length file is replaced with the seed file so ReadXml always
                 ' finds a table.
@@ -116,7 +116,7 @@ Public Class FrmPreset
             End If
             fi = Nothing
 
-            dsXml.ReadXml(sStartupPath)
+            dsXml.ReadXml(sPresetFile)
             dv = dsXml.Tables(0).DefaultView
             ' Single quotes are doubled so a user name containing an apostrophe is still matched
             ' as a literal in the filter.
@@ -220,10 +220,9 @@ Public Class FrmPreset
                             rtfMsgs.ScrollToCaret()
                             rtfMsgs.SelectedRtf = sMsgRtf
 
-                            Dim dtTCPDate As DateTime = Date.UtcNow
                             ' The time is UTC in 24-hour form with no zone suffix. The same string
                             ' is used for sending and for the stored copy.
-                            Dim sTCPDate As String = dtTCPDate.ToString("yyyy-MM-ddTHH:mm:ss")
+                            Dim sTCPDate As String = Date.UtcNow.ToString("yyyy-MM-ddTHH:mm:ss")
                             If CType(ofrmMes, frmPcMessenger).dgMessages.Item("RMark", iRow).Value = "0" Then
                             End If
                             UploadFile.sTcpRTFSnd = ""
@@ -336,16 +335,16 @@ Public Class FrmPreset
             End If
             If e.Alt = True Then
                 Select Case e.KeyCode
-                    Case 66 'B
+                    Case Keys.B
                         ' A direct call does not toggle a CheckOnClick button, so the check is
                         ' flipped by hand first.
                         Me.tsbtnBold.Checked = Not (Me.tsbtnBold.Checked)
                         Call tsbtnBold_Click(Nothing, Nothing)
-                    Case 73 'I
+                    Case Keys.I
                         e.Handled = False
                         Me.tsbtnItalic.Checked = Not (Me.tsbtnItalic.Checked)
                         Call tsbtnItalic_Click(Nothing, Nothing)
-                    Case 79 'O
+                    Case Keys.O
                         Call Color_Click(Nothing, Nothing)
 
                 End Select
@@ -372,12 +371,12 @@ Public Class FrmPreset
 
     Private Sub AddPresetMsg()
         Try
-            Dim lngMsgID As String = Format(Now, "ddMMyyyyHHmmss")
+            Dim sID As String = Format(Now, "ddMMyyyyHHmmss")
             Dim nR As DataRow = dsXml.Tables(0).NewRow
 
             ' Edit and Delete find rows by this ID text, which comes from the local clock to the
             ' second.
-            nR("ID") = lngMsgID
+            nR("ID") = sID
             nR("Message") = Me.rtfPresetMsg.Text
             nR("MessageRtf") = Me.rtfPresetMsg.Rtf
             nR("UserName") = Udp._LocalUser
@@ -385,7 +384,7 @@ Public Class FrmPreset
             dsXml.Tables(0).AcceptChanges()
             ' The whole DataSet is rewritten, so other users' presets and the seed row stay in the
             ' file.
-            dsXml.WriteXml(sStartupPath)
+            dsXml.WriteXml(sPresetFile)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
@@ -399,7 +398,7 @@ Public Class FrmPreset
             Dim dr As DataRow = dsXml.Tables(0).Select("ID='" & Replace(sID, "'", "''") & "'")(0)
             dsXml.Tables(0).Rows.Remove(dr)
             dsXml.Tables(0).AcceptChanges()
-            dsXml.WriteXml(sStartupPath)
+            dsXml.WriteXml(sPresetFile)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
@@ -414,7 +413,7 @@ Public Class FrmPreset
             dr("MessageRtf") = Me.rtfPresetMsg.Rtf
             dr.EndEdit()
             dsXml.Tables(0).AcceptChanges()
-            dsXml.WriteXml(sStartupPath)
+            dsXml.WriteXml(sPresetFile)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
@@ -654,7 +653,7 @@ Public Class FrmPreset
     End Sub
 
     Private Sub dgPreset_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgPreset.KeyDown
-        Dim sChr As String
+        Dim sMessage As String
         Dim i As Integer
         Try
             If e.KeyCode = Keys.Enter Then
@@ -666,11 +665,11 @@ Public Class FrmPreset
             End If
 
             For i = 0 To dgPreset.Rows.Count - 1
-                sChr = dgPreset.Item(1, i).Value.ToString
-                If sChr.Length >= 1 Then
+                sMessage = dgPreset.Item(1, i).Value.ToString
+                If sMessage.Length >= 1 Then
                     ' Only keys without modifiers can match. A letter key's KeyData text is its
                     ' capital, for example Keys.A gives "A".
-                    If UCase(sChr.Substring(0, 1)) = e.KeyData.ToString() Then
+                    If UCase(sMessage.Substring(0, 1)) = e.KeyData.ToString() Then
                         dgPreset.Item(1, i).Selected = True
                         Exit For
                     End If

@@ -6,7 +6,7 @@ Public Class Invite
     'hold UniqueId locally
     Private _LocUniqueId As String
     'boolean value for conferencing mode either new window to open or open in same window
-    Private bNewWidnow As Boolean 'True is newwindow else false
+    Private bNewWindow As Boolean 'True is newwindow else false
 
     'Constructor
     Public Sub New()
@@ -17,7 +17,7 @@ Public Class Invite
         FillMessengerList()
         'Generate UniqueId
         _LocUniqueId = Format(Date.Now, "ddMMyyyyHHmmss")
-        bNewWidnow = True
+        bNewWindow = True
         ' Add any initialization after the InitializeComponent() call.
     End Sub
 
@@ -37,7 +37,7 @@ Public Class Invite
             iIndex = lvConnected.Items.IndexOfKey(RemoteMachine)
             lvInvitation.Items.Add(lvConnected.Items(iIndex).Name, lvConnected.Items(iIndex).Text, 0)
         End If
-        bNewWidnow = True
+        bNewWindow = True
         ' Add any initialization after the InitializeComponent() call.
     End Sub
 
@@ -82,7 +82,7 @@ Public Class Invite
     End Sub
 
     Private Sub btnInvite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInvite.Click
-        Dim _objConferecningForm As Conference
+        Dim objConferenceForm As Conference
         Dim lvItem As ListViewItem
 
         'if no user selcted for invitation
@@ -98,9 +98,9 @@ Public Class Invite
             Udp.startUDPSend(_sOutgoingMessage, lvItem.Name, True)
         Next 'For Each
 
-        _objConferecningForm = Application.OpenForms.Item("Conference")
+        objConferenceForm = Application.OpenForms.Item("Conference")
 
-        If IsNothing(_objConferecningForm) = True Or bNewWidnow = True Then
+        If IsNothing(objConferenceForm) = True Or bNewWindow = True Then
             ' The conference runs on a thread of its own, as an accepted one does, so that it
             ' outlives a chat that opened this window.
             CType(Application.OpenForms("frmPcMessenger"), frmPcMessenger).JoinConference(Nothing, Nothing, Nothing, _LocUniqueId)
@@ -117,16 +117,14 @@ Public Class Invite
 
     Private Sub FillMessengerList()
         'Check whether any member getting log, to display
-        Dim iCount As Int32
         Dim xmlMemberView As DataView
         xmlMemberView = XMLWriter.FillUser
-        iCount = xmlMemberView.Count
 
-        If iCount <> 0 Then
-            Dim dRowAry As DataRow
+        If xmlMemberView.Count <> 0 Then
+            Dim dRow As DataRow
             'Add one by one host name to list to display on UI
-            For Each dRowAry In xmlMemberView.Table.Rows
-                lvConnected.Items.Add(CStr(dRowAry("Host")), CStr(dRowAry("User")), 0)
+            For Each dRow In xmlMemberView.Table.Rows
+                lvConnected.Items.Add(CStr(dRow("Host")), CStr(dRow("User")), 0)
             Next
 
             'Resizing the column width
