@@ -121,17 +121,17 @@ Public Class frmMulti
         ByVal e As System.Windows.Forms.ItemCheckEventArgs _
     ) Handles lvGroups.ItemCheck
         ' ItemCheck fires before Checked changes, so the new state comes from e.NewValue.
-        GetChecked(e.Index, CBool(e.NewValue), Me.lvGroups)
+        UpdateRecipient(e.Index, CBool(e.NewValue), Me.lvGroups)
     End Sub
 
     Private Sub lvUsers_ItemCheck( _
         ByVal sender As Object, _
         ByVal e As System.Windows.Forms.ItemCheckEventArgs _
     ) Handles lvUsers.ItemCheck
-        GetChecked(e.Index, CBool(e.NewValue), Me.lvUsers)
+        UpdateRecipient(e.Index, CBool(e.NewValue), Me.lvUsers)
     End Sub
 
-    Private Sub GetChecked( _
+    Private Sub UpdateRecipient( _
         ByVal iIndex As Integer, _
         ByVal bChecked As Boolean, _
         ByVal oListView As ListView _

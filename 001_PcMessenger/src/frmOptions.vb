@@ -80,7 +80,7 @@ Public Class frmOptions
             Next
             lvUsers.Columns(0).AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
             FillUserGroup()
-            lvUsers.Columns(0).Width = CInt(lvUsers.Columns(0).Width - 2)
+            lvUsers.Columns(0).Width = lvUsers.Columns(0).Width - 2
         Catch ex As Exception
             ShowError(ex.Message, MsgBoxStyle.Critical)
         End Try
@@ -100,13 +100,13 @@ Public Class frmOptions
             ' Schedule format is "M|0", "W|0" or "F|<MB>". Any letter other than M or W is treated
             ' as file size.
             If Not String.IsNullOrEmpty(sSchedule) Then
-                Dim sS() As String
-                sS = sSchedule.Split("|")
-                If sS.Length = 2 Then
-                    If sS(0) = "M" Then
+                Dim sScheduleParts() As String
+                sScheduleParts = sSchedule.Split("|")
+                If sScheduleParts.Length = 2 Then
+                    If sScheduleParts(0) = "M" Then
                         UpDownNum.Enabled = False
                         rdoMonthly.Checked = True
-                    ElseIf sS(0) = "W" Then
+                    ElseIf sScheduleParts(0) = "W" Then
                         UpDownNum.Enabled = False
                         rdoWeekly.Checked = True
                     Else
@@ -114,7 +114,7 @@ Public Class frmOptions
                         rdoFileSize.Checked = True
                         ' UpDownNum accepts only 0 to 1024. A stored size outside that range
                         ' throws into the Catch below, which skips the dictionary setup.
-                        UpDownNum.Value = CDec(sS(1))
+                        UpDownNum.Value = CDec(sScheduleParts(1))
 
                     End If
                 Else
@@ -279,14 +279,14 @@ Public Class frmOptions
             If sUser.Length Then
                 Dim count As Integer
                 Dim sSplit() As String
-                Dim sSplite() As Char = {"|", "\"}
-                Dim sFUser As String = ""
+                Dim cSeparators() As Char = {"|", "\"}
+                Dim sMachine As String = ""
 
-                sSplit = sUser.Split(sSplite, StringSplitOptions.RemoveEmptyEntries)
+                sSplit = sUser.Split(cSeparators, StringSplitOptions.RemoveEmptyEntries)
 
                 For count = 0 To sSplit.Length - 1 Step 2
                     sRUser = sSplit(count)
-                    sFUser = sSplit(count + 1)
+                    sMachine = sSplit(count + 1)
                     ' Match counts how often this user name occurs anywhere in the array, machine
                     ' names included. One hit takes the first branch; more than one takes the Else
                     ' branch.
@@ -304,21 +304,21 @@ Public Class frmOptions
                             End If
                         Next
                         If bFound Then
-                            k.Name = sFUser
+                            k.Name = sMachine
                             k.Tag = sRUser
-                            k.Text = XMLWriter.SetUser(sRUser, sFUser)
+                            k.Text = XMLWriter.SetUser(sRUser, sMachine)
                             k.ImageIndex = 0
                         Else
-                            k.Name = sFUser
+                            k.Name = sMachine
                             k.Tag = sRUser
                             k.Text = sRUser
                             k.ImageIndex = 0
                         End If
 
                     Else
-                        k.Name = sFUser
+                        k.Name = sMachine
                         k.Tag = sRUser
-                        k.Text = XMLWriter.SetUser(sRUser, sFUser)
+                        k.Text = XMLWriter.SetUser(sRUser, sMachine)
                         k.ImageIndex = 0
                         For Each l As ListViewItem In lvUsers.Items
                             If UCase(l.Text) = UCase(k.Tag) Then

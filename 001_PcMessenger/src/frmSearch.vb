@@ -191,8 +191,7 @@ Public Class frmSearch
     Private Sub dgMessages_CellFormatting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgMessages.CellFormatting
         Try
             If dgMessages.Columns(e.ColumnIndex).Name.Equals("DateAndTime") Then
-                Dim dtMyDateTime As DateTime = CType(e.Value, DateTime).ToLocalTime
-                e.Value = dtMyDateTime.ToString("MM/dd/yyy hh:mm:ss tt")
+                e.Value = CType(e.Value, DateTime).ToLocalTime.ToString("MM/dd/yyy hh:mm:ss tt")
             End If
             If dgMessages.Columns(e.ColumnIndex).Name.Equals("MType") Then
                 Dim disp As String = TryCast(e.Value, String)
